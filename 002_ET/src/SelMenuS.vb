@@ -366,7 +366,7 @@ Friend Class SelMenuS
 
         ' ***** Load form1 and bring to front.
         frmMain.BringToFront()
-        Form_Center(Me)
+        SelMenuSubs.Form_Center(Me)
 
         InitTab()
 
@@ -399,6 +399,7 @@ Friend Class SelMenuS
         lvAvl.Items.Clear()
 
         PNodes = Nothing
+        tvAvl.SelectedNode = Nothing ' Mono collapses a selected node it removes, which would run tvAvl_Collapse
         tvAvl.Nodes.Clear()
 
         ' return unload value
@@ -1623,6 +1624,7 @@ Friend Class SelMenuS
         PNodes = Nothing
         PNodes = New Collection
         NodeLast = Nothing
+        tvAvl.SelectedNode = Nothing ' Mono collapses a selected node it removes, which would run tvAvl_Collapse
         tvAvl.Nodes.Clear()
         lbAvl.Items.Clear()
         lvAvl.Items.Clear()
@@ -1858,7 +1860,7 @@ Friend Class SelMenuS
                     SelectLVwTV(IPos, 0)
                 Else
                     Pnode = CType(PNodes(tvAvl.SelectedNode.Tag.ToString()), clsPNode)
-                    If Pnode.Leaf = False And Convert.ToInt32(tvAvl.SelectedNode.Tag.ToString().Substring(2)) = 1 Then
+                    If Pnode.Leaf = False And Convert.ToInt32(tvAvl.SelectedNode.Tag.ToString().Substring(2)) = Selat.NElmt + 1 Then
                         'Selects All if root is selected no matter whether
                         'tvAvl.selected value = false or true (enabled = true or false)
                         SelAllButton()

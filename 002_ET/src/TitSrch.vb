@@ -329,13 +329,13 @@ Friend Class TitSrch
     	'
 	End Sub
 	
-	Private Sub Option1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Option1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optBeginsWith.CheckedChanged, optContainsString.CheckedChanged, optContainsWord.CheckedChanged
     		'
     		'The following makes certain the Wild Cards check box appropriately represented
     		'IF ISRCHTYPE=3 (Truly contains suppress wild card check-off, else if beign or contains
     		' make certain wild cards appear
             If eventSender.Checked Then
-                If ISrchType = 3 Then
+                If eventSender Is optContainsWord Then
                     Me.chkWildcards.CheckState = 0
                     Me.chkWildcards.Visible = False
                 Else

@@ -158,6 +158,22 @@ Public Class clsETEleTab
 
 
     End Property
+    Public Property ISel(ByVal I As Int32) As Int32 'the available list IAvl under the name SelMenuS uses
+        Get
+            Return IAvlA(I)
+        End Get
+        Set(ByVal Value As Int32)
+            IAvlA(I) = Value
+        End Set
+    End Property
+    Public Property Elecrd(ByVal I As Int32) As Int32 'the available list IAvl under the name TitSrch uses
+        Get
+            Return IAvlA(I)
+        End Get
+        Set(ByVal Value As Int32)
+            IAvlA(I) = Value
+        End Set
+    End Property
 
 
     Public ReadOnly Property IAtrSrtP(ByVal I As Int32) As Int32
@@ -894,8 +910,10 @@ Public Class clsETEleTab
 
         End If
         Nse = NseCan
+        ReDim IseFA(NElmt) 'the selected flags follow the restored selection
         For I = 1 To NseCan
             Ise(I) = IseCan(I)
+            IseF(Ise(I)) = True
         Next
 
 

@@ -187,7 +187,7 @@ Public Class frmExcelExport
 
                 ' List position e.Index is used as the DT column index, so TabTits must be in DT
                 ' column order. Type codes 1 and 3 are the fields kept when chkJustNum is set.
-                If chkJustNum.Checked = False Or ISetFldTyp(Selat.DT.Columns(ichkItem - 1).DataType.Name) = 1 Or ISetFldTyp(Selat.DT.Columns(ichkItem - 1).DataType.Name) = 3 Then
+                If chkJustNum.Checked = False Or SelMenuSubs.ISetFldTyp(Selat.DT.Columns(ichkItem - 1).DataType.Name) = 1 Or SelMenuSubs.ISetFldTyp(Selat.DT.Columns(ichkItem - 1).DataType.Name) = 3 Then
                     clbAgg.Items.Add(clbColumns.Items(e.Index), False)
                 End If
             End If
@@ -216,7 +216,7 @@ Public Class frmExcelExport
         ' check marks come back only from the saved Selat.IAgg.
         clbAgg.Items.Clear()
         For i = 1 To clbColumns.Items.Count
-            If chkJustNum.Checked = False Or ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3 Then
+            If chkJustNum.Checked = False Or SelMenuSubs.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or SelMenuSubs.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3 Then
                 bChk = False
                 For j = 1 To Selat.NAgg
                     If Selat.IAgg(j) = i Then
@@ -261,14 +261,14 @@ Public Class frmExcelExport
             clbColumns.SetItemChecked(i - 1, False)
         Next
         For i = 1 To Selat.NAtrSrt - 1
-            ' IAtrSrtP holds 1-based column numbers; list indexes are 0-based.
-            clbColumns.SetItemChecked(Selat.IAtrSrtP(i) - 1, True)
+            ' IAtrFldPosinTab holds each sort attribute's 1-based column number; list indexes are 0-based.
+            clbColumns.SetItemChecked(Selat.IAtrFldPosinTab(Selat.IAtrSrtP(i)) - 1, True)
         Next
     End Sub
     Private Sub btnSelBinary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelBinary.Click
         Dim i As Integer
         For i = 1 To clbColumns.Items.Count
-            If ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3 Then
+            If SelMenuSubs.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or SelMenuSubs.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3 Then
                 clbColumns.SetItemChecked(i - 1, True)
             End If
         Next

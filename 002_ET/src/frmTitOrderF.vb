@@ -206,7 +206,7 @@ Friend Class frmTitOrderF
                                ByVal eventArgs As System.EventArgs) _
                                Handles MyBase.Load
         '  Set up defaults and show the menu
-        Form_Center(Me)
+        SelMenuSubs.Form_Center(Me)
 
         Dim I, K, IDE As Integer
         Dim L2, L4, L6, L8 As Integer

@@ -16,6 +16,7 @@ Public Enum eDBType
   MySql
 End Enum
 
+Namespace Global.MDGenSubs
 Public Class clsDataSource
   ' ******************  Current Data Source ******************
   Public cnn As OleDbConnection
@@ -35,6 +36,18 @@ Public Class clsDataSource
 
   Public strCurDataSource As String                  ' string that summarizes current database
   Private strCnn As String                           ' Last Connection String used.
+
+  ' ds.Dbo is the open database: this object's cnn and bDBOpen.
+  Public ReadOnly Property Dbo() As clsDataSource
+    Get
+      Return Me
+    End Get
+  End Property
+
+  Public Sub CloseDB()
+    If Not cnn Is Nothing Then cnn.Close()
+    bDBOpen = False
+  End Sub
 
 
   Public Function OpenDataSource() As Boolean
@@ -345,3 +358,4 @@ Public Class clsDataSource
 
 
 End Class
+End Namespace

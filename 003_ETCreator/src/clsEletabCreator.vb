@@ -51,6 +51,8 @@ Public Class clsEletabCreator
 
     Public Helpfile As String
     Public HP As HelpProvider = New HelpProvider
+    Public DBI As New ET.clsDataSourceInfo 'MDA database info handed in by the caller; becomes Pref.DefMDADBI
+    Public bMDAccess As Boolean = False
     Public Sub New()
     
         Call InitKeyWords()
@@ -61,6 +63,10 @@ Public Class clsEletabCreator
         'Initialization
 
         Pref = Pref2
+        Pref.DefSDSDBI.IDatabaseType = 2
+        Pref.DefSDSDBI.strServer = Pref.DefSqlServerServer
+        Pref.DefSDSDBI.strDatabase = Pref.DefSqlServerDatabase
+        Pref.DefMDADBI = DBI
 
     End Sub
     Public Function ShowCreateEletabForms(ByRef EtabsI As ET.clsETEleTabs) As Boolean
@@ -120,9 +126,11 @@ Public Class clsEletabCreator
                                "Save the Element Table Definition?", _
                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 EtDeffile = ""
-                ETabs.Clear()
+                Dim ETabsAll As ET.clsETEleTabs = ETabs 'the caller's tables stay as they are
+                ETabs = New ET.clsETEleTabs
                 ETabs.Add(et, et.Desc)
                 WriteEtdSavefile(True)
+                ETabs = ETabsAll
             End If
         Else
             MessageBox.Show("An Element Table was not created.", "No Element Table Created.", _
@@ -329,7 +337,7 @@ Public Class clsEletabCreator
                             Case 2
                                 ds.dsInfo.IDatabaseType = ValInt(SRLine)
                             Case 3
-                                ds.dsInfo.strServer = SRLine
+                                ds.dsInfo.gDSN = SRLine
                                 If Len(ds.dsInfo.strServer) = 0 Then
                                     ds.dsInfo.strServer = ""
                                 End If
@@ -380,7 +388,7 @@ Public Class clsEletabCreator
                             ICurKeyWord = ICurKeyWord * (-1)
                             RSSql = ""
                         Else
-                            RSSql &= SRLine
+                            RSSql &= IIf(LineCntr > 2, vbCrLf, "") & SRLine
                         End If
                     Case KeyWordsI(9)
                         ETName = Valu
@@ -420,7 +428,7 @@ Public Class clsEletabCreator
                             If JRet > 0 Then
                                 If CreateEletab(IAtSetup, False, et) Then
                                     ETabs.Add(et, et.Desc)
-                                    Call FileParts(et.dsInfo.strServer, fileIn, Path)
+                                    Call FileParts(et.dsInfo.gDSN, fileIn, Path)
                                     EtIncrement = EtIncrement + 1
                                     Msg = Msg & et.Desc & vbCrLf
 
@@ -438,7 +446,7 @@ Public Class clsEletabCreator
 
                     Case KeyWordsI(15)
                         LineCntr = LineCntr + 1
-                        Select Case LineCntr
+                        Select Case IIf(SRLine = "9999", 9999, LineCntr)
                             Case 1
                                 ICurKeyWord = ICurKeyWord * (-1)
                                 et.NAtrSrt = 0
@@ -454,7 +462,7 @@ Public Class clsEletabCreator
 
                     Case KeyWordsI(16)
                         LineCntr = LineCntr + 1
-                        Select Case LineCntr
+                        Select Case IIf(SRLine = "9999", 9999, LineCntr)
                             Case 1
                                 ICurKeyWord = ICurKeyWord * (-1)
                                 et.NAtrDsp = 0
@@ -524,7 +532,7 @@ Public Class clsEletabCreator
                     Case KeyWordsI(28) 'MDADatabase
                         et.MDABuilder.MDAOutDBI.strDbFile = Valu
                         et.MDABuilder.MDAOutDBI.strDatabase = Valu
-                        et.MDABuilder.MDAOutDBI.strExcelFile = Valu
+                        et.MDABuilder.MDAOutDBI.strDbFile = Valu
                     Case KeyWordsI(29) 'MDADims
                         LineCntr = LineCntr + 1
                         If LineCntr = 1 Then
@@ -613,6 +621,9 @@ Public Class clsEletabCreator
                 PutFileName(Pref.DefEtdDir, EtDeffile, "Select Element Table Definition File to Write", _
                             "Element Table Defs (*.etd)|*.etd|All Files (*.*)|*.*")
             End If
+            If Len(EtDeffile) = 0 Then
+                Exit Sub
+            End If
             Call FileParts(EtDeffile, Path, fileIn)
 
             If DirExist(Path) = 0 Then
@@ -622,9 +633,6 @@ Public Class clsEletabCreator
                                 & vbCrLf & vbCrLf & Application.StartupPath, "Default Savefile Folder Does not Exist.", MessageBoxButtons.OK)
                 Pref.DefEtdDir = Application.StartupPath
                 EtDeffile = Pref.DefEtdDir & fileIn
-                Exit Sub
-            End If
-            If Len(EtDeffile) = 0 Then
                 Exit Sub
             End If
             '//Delete EtDeffile if it already exists
@@ -639,7 +647,7 @@ Public Class clsEletabCreator
                 SW.WriteLine(KeyWordsI(27) & IIf(EtItem.dsInfo.IAuthType = enumAuthenticationType.eatSqlServer, "Sql Server", "Windows"))
                 SW.WriteLine(KeyWordsI(3))
                 SW.WriteLine(Convert.ToInt16(EtItem.dsInfo.IDatabaseType).ToString)
-                SW.WriteLine(EtItem.dsInfo.strServer)
+                SW.WriteLine(EtItem.dsInfo.gDSN)
                 SW.WriteLine(EtItem.dsInfo.strDatabase)
                 SW.WriteLine(EtItem.dsInfo.strUsername)
                 SW.WriteLine(EtItem.dsInfo.strPassword)
@@ -709,7 +717,7 @@ Public Class clsEletabCreator
                 If EtItem.MDABuilder.MDAOutDBI.IDatabaseType = enumDatabaseType.edtAccessOlderDatabase Then
                     SW.WriteLine(KeyWordsI(28) & EtItem.MDABuilder.MDAOutDBI.strDbFile) 'MDADatabase
                 ElseIf EtItem.MDABuilder.MDAOutDBI.IDatabaseType = enumDatabaseType.edtExcel2007OrNewerworkbook Then
-                    SW.WriteLine(KeyWordsI(28) & EtItem.MDABuilder.MDAOutDBI.strExcelFile) 'MDADatabase
+                    SW.WriteLine(KeyWordsI(28) & EtItem.MDABuilder.MDAOutDBI.strDbFile) 'MDADatabase
                 Else
                     SW.WriteLine(KeyWordsI(28) & EtItem.MDABuilder.MDAOutDBI.strDatabase) 'MDADatabase
                 End If
@@ -729,6 +737,7 @@ Public Class clsEletabCreator
                 SW.WriteLine(KeyWordsI(35) & EtItem.MDABuilder.MDAOutDBI.strServer) 'MDAOutputSSServer
                 SW.WriteLine(KeyWordsI(36) & EtItem.MDABuilder.MDAOutDBI.IAuthType.ToString) 'MDASSAuthType
             Next
+            SW.WriteLine(KeyWordsI(2))
             SW.Close()
 
             MsgBox(" Element " & SingPlrl("Table", ETabs.Count) & " written to Savefile: " & vbCrLf & vbCrLf & _
@@ -800,6 +809,7 @@ Public Class clsEletabCreator
         et.Helpfile = Helpfile
 
         et.bMDAD = True
+        et.MDABuilder.bMDAccess = bMDAccess
         et.bLimitedVersion = bLimitedVersion
 
 
@@ -829,12 +839,12 @@ Public Class clsEletabCreator
             End If
         Next
         If bFound Then
-            If IDfld.StartsWith(TblName & ".") Then IDfld = IDfld.Remove(0, TblName.Length)
+            If IDfld.StartsWith(TblName & ".") Then IDfld = IDfld.Remove(0, TblName.Length + 1)
             For I = 1 To NTitFlds
-                If TitFlds(I).StartsWith(TblName & ".") Then TitFlds(I) = TitFlds(I).Remove(0, TblName.Length)
+                If TitFlds(I).StartsWith(TblName & ".") Then TitFlds(I) = TitFlds(I).Remove(0, TblName.Length + 1)
             Next
             For I = 1 To NAtFlds + NAtFldsExt
-                If AtFldTit(I).StartsWith(TblName & ".") Then AtFldTit(I) = AtFldTit(I).Remove(0, TblName.Length)
+                If AtFldTit(I).StartsWith(TblName & ".") Then AtFldTit(I) = AtFldTit(I).Remove(0, TblName.Length + 1)
             Next
         End If
 
@@ -1097,7 +1107,7 @@ Public Class clsEletabCreator
         'Purpose: Shows the help file and a pre-selected index subject
         HP.HelpNamespace = Helpfile
 
-        Help.ShowHelp(frm, HP.HelpNamespace, HelpNavigator.KeywordIndex, strIndexSubject)
+        System.Windows.Forms.Help.ShowHelp(frm, HP.HelpNamespace, HelpNavigator.KeywordIndex, strIndexSubject)
 
     End Sub
 

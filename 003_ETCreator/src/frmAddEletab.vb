@@ -22,7 +22,7 @@ Public Class frmAddEletab
         If dbs.dsInfo.IDatabaseType = 3 Then
             Label2.Text = "Name:"
             Label3.Text = "Location:"
-            MDGenSubs.GSubs.FileParts(dbs.dsInfo.strServer, strDatabase, strServer)
+            MDGenSubs.GSubs.FileParts(dbs.dsInfo.gDSN, strDatabase, strServer)
             lblDSName.Text = strServer
             lblDSLocation.Text = strDatabase
 
@@ -30,7 +30,7 @@ Public Class frmAddEletab
             Label2.Text = "Name:"
             Label3.Text = "Location:"
 
-            MDGenSubs.GSubs.FileParts(dbs.dsInfo.strServer, strDatabase, strServer)
+            MDGenSubs.GSubs.FileParts(dbs.dsInfo.gDSN, strDatabase, strServer)
             lblDSName.Text = strServer
             lblDSLocation.Text = strDatabase
             rbTableMenu.Enabled = True

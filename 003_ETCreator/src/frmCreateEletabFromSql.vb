@@ -55,7 +55,7 @@ Public Class frmCreateEletabFromSql
 
         ' For Excel sources there is no table to choose; Combo1Change builds the query from the
         ' worksheet name instead, e.g. worksheet Data gives "Select * From [Data$]".
-        If etCreater.ds.dsInfo.IDatabaseType = MDGCreator.clsDsDbInfo.iDBTypes.MSExcel Then
+        If etCreater.ds.dsInfo.IDatabaseType = MDGenSubs.enumDatabaseType.edtExcel2007OrNewerworkbook Then
             cmbTable.Enabled = False
         End If
 
@@ -70,7 +70,7 @@ Public Class frmCreateEletabFromSql
 
     Sub Combo1Change()
 
-        If etCreater.ds.dsInfo.IDatabaseType = MDGCreator.clsDsDbInfo.iDBTypes.MSExcel Then
+        If etCreater.ds.dsInfo.IDatabaseType = MDGenSubs.enumDatabaseType.edtExcel2007OrNewerworkbook Then
             txtSql.Text = "Select * From [" & etCreater.ds.WorkSheetName & "$]"
         Else
             txtSql.Text = "Select * From " & cmbTable.Text

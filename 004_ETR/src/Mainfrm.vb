@@ -229,14 +229,14 @@ Friend Class Mainfrm
         ' HelpNamespace is set on frmMain's HelpProvider, and ShowHelp then reads it back from
         ' this form's HP.
         frmMain.HP.HelpNamespace = Helpfile
-        Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.TableOfContents)
+        Windows.Forms.Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.TableOfContents)
 
     End Sub
 
 
     Public Sub ShowHelpIndex()
         frmMain.HP.HelpNamespace = Helpfile
-        Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.Index)
+        Windows.Forms.Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.Index)
 
     End Sub
 
@@ -286,9 +286,9 @@ Friend Class Mainfrm
         tabET.Rows.Clear()
         For Each eti In ETabs
             Select Case eti.dsInfo.IDBTyp
-                Case ET.eDBType.Xcel, ET.eDBType.CSV
+                Case Global.ET.eDBType.Excel, Global.ET.eDBType.Access
                     FileParts(eti.dsInfo.gDSN, Filen, DBN)
-                Case ET.eDBType.Sql, ET.eDBType.SqlSvrExcel
+                Case Global.ET.eDBType.SqlServer, Global.ET.eDBType.Oracle
                     Filen = eti.dsInfo.gDSN
                     DBN = eti.dsInfo.gCat
             End Select

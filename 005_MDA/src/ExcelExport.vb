@@ -218,7 +218,7 @@ Public Class ExcelExport
 
     Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         HP.HelpNamespace = Selat.Helpfile
-        Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Excel Export")
+        Windows.Forms.Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Excel Export")
     End Sub
 
     Private Sub ExcelExport_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

@@ -114,9 +114,9 @@ Public Class clsMDA
                 If DTabs(IdDimP).Rows.Count > MaxRowsIDSort Then
                     IElementOrder(1) = 1
                 End If
-                EleTab.TabSetup(cnn:=DB.Cnn, DT:=DTabs(IdDimP), MDATabName:="", DimTitle:=DimTit(IdDimP), IDField:=DimTit(IdDimP) & "_ID", IFields:=1, _
-                                DTFldTit:=Names, NFldsDT:=NDimP,
-                                EleTitles:=EleTitlesUsed, IOrdr:=IElementOrder)
+                EleTab.TabSetup(cnnI:=DB.Cnn, DTI:=DTabs(IdDimP), UNamei:="", TableNameI:=DimTit(IdDimP), strTabIdx:=DimTit(IdDimP) & "_ID", NTitFldsI:=1, _
+                                strTitFldsI:=Names, NAt:=NDimP,
+                                strAtFldTit:=EleTitlesUsed, IDspOnly:=IElementOrder)
                 EleTab.Helpfile = HelpFile
                 EleTab.IHelpOn = 1
 
@@ -208,11 +208,11 @@ Public Class clsMDA
         ReDim strAtFlds(NDim, MaxNtfld)
         For IDimP = 1 To NDim
             For ISeP = 1 To EleTabs(IDimP).NAtFlds
-                strAtFlds(IDimP, ISeP) = EleTabs(IDimP).AtFldTit(IElmt:=ISeP)
+                strAtFlds(IDimP, ISeP) = EleTabs(IDimP).AtFldTit(IFld:=ISeP)
             Next
         Next
-        Return DB2.Create(INDim:=NDim, DimTitles:=DimTit, NAtFlds:=NAtFldsD, _
-                     strAtFlds:=strAtFlds)
+        Return DB2.Create(NDim:=NDim, DimTit:=DimTit, NAtr:=NAtFldsD, _
+                     AtributesColumns:=strAtFlds)
     End Function
 
     ''' <summary>
@@ -728,7 +728,7 @@ Public Class clsMDA
         ' through FixSQLConst.
         SQl = "Select " & AddBraket(Me.DimTit(ICalcDim) & "_ID") & " from " & AddBraket(Me.DimTit(ICalcDim)) & " Where " &
         AddBraket(Calc.Value1) & " = '" & FixSQLConst(Calc.Value2) & "' and MDA_Element_Type='Base_Element' "
-        DTab = DB.GetTab(SQl:=SQl, strTabName:="Calcs")
+        DTab = DB.GetTab(strQry:=SQl, setName:="Calcs")
         If DTab.Rows.Count > 0 Then
             For Each DR In DTab.Rows
                 ColEle.Add(DR(0))
@@ -758,7 +758,7 @@ Public Class clsMDA
         ' Drops the trailing "and ". With empty lists it drops the one after Base_Element, leaving
         ' only the type filter.
         SQl = SQl.Remove(SQl.Length - 4)
-        DTab = DB.GetTab(SQl:=SQl, strTabName:="Calcs")
+        DTab = DB.GetTab(strQry:=SQl, setName:="Calcs")
         If DTab.Rows.Count > 0 Then
             For Each DR In DTab.Rows
                 ColEle.Add(DR(0))
@@ -1036,7 +1036,7 @@ Public Class clsMDA
         Etit = EleTabs(IDim).FullTitle(IEEl)
     End Function
     Public Function EtitChange(ByVal IEEl As Integer, ByVal IDim As Integer, ByVal NewEtit As String) As Boolean
-        Return EleTabs(IDim).TitleChange(IEEl:=IEEl, newTit:=NewEtit)
+        Return EleTabs(IDim).TitleChange(IPos:=IEEl, strTitle:=NewEtit)
 
     End Function
 

@@ -79,6 +79,8 @@ Public Class frmCalc
                 ByVal e As System.EventArgs) _
                 Handles TabControl1.SelectedIndexChanged
 
+        ' Mono raises this while Load adds the first tab, before the arrays exist.
+        If ICalcDimFlg Is Nothing Then Exit Sub
         ' SelAts items are 1-based.
         Selat = SelAts.Item(TabControl1.SelectedIndex + 1)
         Call LoadCalcs()
@@ -246,7 +248,7 @@ Public Class frmCalc
                               ByVal e As System.EventArgs) Handles btnHelp.Click
 
         HP.HelpNamespace = Selat.Helpfile
-        Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Calculations")
+        Windows.Forms.Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Calculations")
     End Sub
 
     Public Sub LoadCalcs()

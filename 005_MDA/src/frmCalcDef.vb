@@ -556,7 +556,7 @@ Public Class frmCalcDef
     Private Sub btnHelp_Click(sender As System.Object, e As System.EventArgs) Handles btnHelp.Click
 
         HP.HelpNamespace = Selat.Helpfile
-        Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Calculation Types")
+        Windows.Forms.Help.ShowHelp(Me, HP.HelpNamespace, HelpNavigator.KeywordIndex, "Calculation Types")
 
     End Sub
     '

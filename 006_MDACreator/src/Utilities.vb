@@ -16,3 +16,12 @@ Public Enum AddAttributesOption
     PromptAttributes
     ForceAttributes
 End Enum
+''' <summary>
+''' Field types as set by clsMDABuilder.ISetFldTyp from a column's data type name.
+''' </summary>
+Public Enum eFldType
+    [String]
+    Number
+    DateTime
+    [Integer]
+End Enum

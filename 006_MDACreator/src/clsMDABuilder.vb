@@ -46,12 +46,8 @@ Partial Public Class clsMDABuilder
     'Variables for the Build
     '----------------------------------------
     '
-    Public MDAOutDatabaseType As Integer
-    Public MDASServer As String = ""
-    Public MDADb As String = "" 'File Name for the Database to be built
-    Public MDASSAuthenticationType As Integer = 1 'Windows Integrated Security
-    Public MDASSUsername As String = "" 'Sql Server User Name
-    Public MDASSPassword As String = "" 'Sql Server Password
+    'MDAOutDatabaseType, MDASServer, MDADb, MDASSAuthenticationType (1 Windows Integrated Security),
+    'MDASSUsername, MDASSPassword: MDAOutDBI's values (clsMDABuilder.Attributes.vb)
     Public fShwStat As frmShwStat
     Public VALL As Double
     Public PER As Double
@@ -118,7 +114,7 @@ Partial Public Class clsMDABuilder
     Public NAtrSrt As Integer = 0
     Public IAtrSrt() As Integer
     Public IAtrPosinTab() As Integer
-    Public Pref As clsPref
+    Public Pref As New clsPref
     Public bMDAccess As Boolean = False
     '
     Public Sub Init(ByVal Pref2 As clsPref)
@@ -168,6 +164,7 @@ Partial Public Class clsMDABuilder
         ' The viewer is offered only after a completed build, and only when not already running
         ' inside MDAccess.
         If Not bCancel And Not bMDAccess Then StartMDAccess()
+        Return Not bCancel
     End Function
     Public Sub StartMDAccess()
         Dim bAsk As Boolean = True
@@ -212,12 +209,12 @@ Partial Public Class clsMDABuilder
         UpdateStatusText("Begin Build...", DataTbl.Rows.Count)
         If IDimensionalAttributesOption <> 0 Then
             bCancel = FindDimensionalAttributes()
-            If bCancel Then Exit Function
+            If bCancel Then Return True
         End If
 
         DoNewSort()
 
-        If MDAOutDatabaseType = eMDADatabaseType_Choice.Access_Mda Then
+        If MDAOutDatabaseType = EOutDatabaseTypes.eAccess Then
             bCancel = MDAAccessBuildDatabase()
         Else
             bCancel = MDASSBuildDatabase()
@@ -472,7 +469,7 @@ Partial Public Class clsMDABuilder
         Try
             ' Opens a new connection to the target database. The ByRef parameter is replaced, so
             ' the caller carries on with this connection.
-            If MDASSAuthenticationType = eMDASSAuthentication.Windows Then
+            If MDASSAuthenticationType = ESSAuthenticationType.eWindowsAuthentication Then
                 strCmd = "Server=" & MDASServer & ";database=" & MDADb & ";Integrated Security=SSPI;"
             Else
                 strCmd = "Server=" & MDASServer & ";uid=" & MDASSUsername & _
@@ -852,7 +849,7 @@ Partial Public Class clsMDABuilder
         Dim strCmd As String
         Try
             ' Connects to master because the target database may not exist yet.
-            If MDASSAuthenticationType = eMDASSAuthentication.Windows Then
+            If MDASSAuthenticationType = ESSAuthenticationType.eWindowsAuthentication Then
                 strCmd = "Server=" & MDASServer & ";Initial Catalog=master;Integrated Security=SSPI;"
             Else
                 strCmd = "Server=" & MDASServer & ";uid=" & MDASSUsername & ";pwd=" & _

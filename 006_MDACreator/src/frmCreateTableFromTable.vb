@@ -62,6 +62,7 @@ Partial Public Class frmCreateTableFromTable
 
       End If
     Next I
+    NAtFlds = lbSelAtr.Items.Count
     Call AllocateFields()
   End Sub
   Public Sub AllocateFields()

@@ -404,7 +404,7 @@ Public Class frmMDABuilder
         End If
     End Sub
 
-    Private Sub txtSSDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSSDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSSDatabase.TextChanged
         If cmbSSDatabase.Text.Length > 0 And txtSServer.Text.Length > 0 Then btnOK.Enabled = True
     End Sub
 
@@ -443,9 +443,9 @@ Public Class frmMDABuilder
         DBI.strUsername = txtUsername.Text
         DBI.strPassword = txtPassword.Text
         If rbSqlServerAuth.Checked Then
-            DBI.IAuthType = eDBAuthenticationType.eSQLServerAuthentication
+            DBI.IAuthType = clsMDABuilder.ESSAuthenticationType.eSQLServerAuthentication
         Else
-            DBI.IAuthType = eDBAuthenticationType.eWindowsAuthentication
+            DBI.IAuthType = clsMDABuilder.ESSAuthenticationType.eWindowsAuthentication
         End If
 
     End Sub
@@ -455,12 +455,12 @@ Public Class frmMDABuilder
     ''' </summary>
     Sub Sett(ByVal DBI As clsDBAccessInfo)
 
-        DBI.Copy(DBI)
+        DBI.Copy(Me.DBI)
         txtSServer.Text = DBI.strServer
         cmbSSDatabase.Text = DBI.strDatabase
         txtUsername.Text = DBI.strUsername
         txtPassword.Text = DBI.strPassword
-        If DBI.IAuthType = eDBAuthenticationType.eWindowsAuthentication Then
+        If DBI.IAuthType = clsMDABuilder.ESSAuthenticationType.eWindowsAuthentication Then
             rbWindowsAuth.Checked = True
         Else
             rbSqlServerAuth.Checked = True

@@ -10,16 +10,16 @@ Partial Class frmShwStat
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents HScroll1 As System.Windows.Forms.ProgressBar
+    Public WithEvents HScroll1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents lblDiskSpace As System.Windows.Forms.Label
+    Public WithEvents lblDiskSpace As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents lblNumRecs As System.Windows.Forms.Label
+    Public WithEvents lblNumRecs As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents lblNumCopied As System.Windows.Forms.Label
+    Public WithEvents lblNumCopied As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents lblPercentComplete As System.Windows.Forms.Label
-    Friend WithEvents SS As System.Windows.Forms.StatusStrip
+    Public WithEvents lblPercentComplete As System.Windows.Forms.Label
+    Public WithEvents SS As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents btnCancel As System.Windows.Forms.Button
 

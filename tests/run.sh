@@ -1,0 +1,14 @@
+#!/usr/bin/env bash
+# The README's test command: builds the suite, starts the SQL Server stand-in, runs the tests under Mono and Xvfb.
+# The last line printed is "N passed, N failed"; the exit code is non-zero on any failure.
+set -eo pipefail
+cd "$(dirname "$0")/.."
+dotnet build ETR.slnx -nologo -v q -clp:ErrorsOnly
+export MONO_IOMAP=all HOME="${HOME:-/root}"
+export ETR_SQLSERVER_DIR="${ETR_SQLSERVER_DIR:-$(mktemp -d)}"
+if [ -f bin/Debug/SqlServerStandIn.exe ]; then
+    mono bin/Debug/SqlServerStandIn.exe & server=$!
+    trap 'kill $server 2>/dev/null || true' EXIT
+    sleep 2
+fi
+xvfb-run -a mono bin/Debug/ETRTests.exe "$@"
