@@ -521,7 +521,7 @@ Friend Class Mainfrm
 
         ' The table's own data source is opened before the dialog, so the edit form works against
         ' the source the table was built from.
-        EtCreator.ds.dsInfo = et.dsInfo
+        et.dsInfo.CopyTo(EtCreator.ds.dsInfo)
         EtCreator.ds.OpenDataSource()
         ' Tables with IAtSetup = 1 are edited in frmCreateEletabFromTable. Any other value goes to
         ' frmCreateEletabFromSql.

@@ -92,7 +92,7 @@ Namespace System.Data.OleDb
             If m_cnn Is Nothing OrElse m_cnn.State <> ConnectionState.Open Then
                 Throw New InvalidOperationException("The command requires an open and available Connection. The connection's current state is closed.")
             End If
-            Dim Cmd As DbCommand = m_cnn.Inner.CreateCommand()
+            Dim Cmd As DbCommand = m_cnn.CommandConnection().CreateCommand()
             Cmd.CommandText = JetSql.Translate(m_strSql, m_cnn.bSqlite)
             Cmd.CommandTimeout = m_iTimeout
             If m_Trans IsNot Nothing Then Cmd.Transaction = m_Trans
@@ -110,7 +110,11 @@ Namespace System.Data.OleDb
 
         Public Overrides Function ExecuteNonQuery() As Integer
             Using Cmd As DbCommand = InnerCommand()
-                Return Cmd.ExecuteNonQuery()
+                Try
+                    Return Cmd.ExecuteNonQuery()
+                Finally
+                    If Cmd.Connection IsNot m_cnn.Inner Then Cmd.Connection.Close()
+                End Try
             End Using
         End Function
 
@@ -127,8 +131,11 @@ Namespace System.Data.OleDb
         Public Shadows Function ExecuteReader(ByVal behavior As CommandBehavior) As OleDbDataReader
             Dim Cmd As DbCommand = InnerCommand()
             Dim bClose As Boolean = (behavior And CommandBehavior.CloseConnection) <> 0
-            Return New OleDbDataReader(Cmd, Cmd.ExecuteReader(If(m_cnn.bSqlite, CommandBehavior.Default, behavior And Not CommandBehavior.CloseConnection)),
-                                        If(bClose, m_cnn, Nothing), m_cnn.bSqlite)
+            Dim bOwn As Boolean = Cmd.Connection IsNot m_cnn.Inner      'a connection of its own: closed with the reader
+            behavior = If(m_cnn.bSqlite, CommandBehavior.Default, behavior And Not CommandBehavior.CloseConnection)
+            Dim Rdr As New OleDbDataReader(Cmd, Cmd.ExecuteReader(If(bOwn, behavior Or CommandBehavior.CloseConnection, behavior)), If(bClose, m_cnn, Nothing), m_cnn.bSqlite)
+            If Not bOwn Then m_cnn.MainReader = Rdr
+            Return Rdr
         End Function
         Protected Overrides Function ExecuteDbDataReader(ByVal behavior As CommandBehavior) As DbDataReader
             Return ExecuteReader(behavior)

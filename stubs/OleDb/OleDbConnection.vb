@@ -16,6 +16,8 @@ Namespace System.Data.OleDb
         Private m_strCnn As String = ""
         Friend Inner As DbConnection        'the connection doing the work (SqliteConnection or SqlConnection)
         Friend bSqlite As Boolean           'Jet / ACE / Excel / MSDAORA: the Jet SQL is translated for SQLite
+        Friend MainReader As OleDbDataReader    'SQLOLEDB: the reader holding Inner
+        Private m_strSqlCnn As String
 
         Public Sub New()
         End Sub
@@ -94,7 +96,8 @@ Namespace System.Data.OleDb
                 Inner = SqliteFile(strFile)
             ElseIf strProv.StartsWith("SQLOLEDB") OrElse strProv.StartsWith("SQLNCLI") OrElse strProv.StartsWith("MSOLEDBSQL") Then
                 bSqlite = False
-                Inner = New SqlConnection(SqlClientString())
+                m_strSqlCnn = SqlClientString()
+                Inner = New SqlConnection(m_strSqlCnn)
                 Inner.Open()
             Else
                 Throw New InvalidOperationException("The '" & CnnValue("Provider") & "' provider is not registered on the local machine.")
@@ -118,6 +121,16 @@ Namespace System.Data.OleDb
             Return strDir
         End Function
 
+        ' The connection a command runs on. While a reader holds a SqlClient connection, SQLOLEDB runs
+        ' further commands on a connection of their own, to the same database.
+        Friend Function CommandConnection() As DbConnection
+            If bSqlite OrElse MainReader Is Nothing OrElse MainReader.IsClosed Then Return Inner
+            Dim Cn As New SqlConnection(m_strSqlCnn)
+            Cn.Open()
+            If Inner.Database <> "" AndAlso Cn.Database <> Inner.Database Then Cn.ChangeDatabase(Inner.Database)
+            Return Cn
+        End Function
+
         ' The SqlClient connection string equivalent to the SQLOLEDB one.
         Private Function SqlClientString() As String
             Dim Sb As New SqlConnectionStringBuilder()
@@ -137,6 +150,7 @@ Namespace System.Data.OleDb
 
         Public Overrides Sub Close()
             If Inner Is Nothing Then Return
+            MainReader = Nothing
             Inner.Close()
             Inner.Dispose()
             Inner = Nothing
