@@ -359,9 +359,8 @@ Friend Class TitSrch
 	
     ''' <summary>
     ''' Returns 0 when the pieces cannot be matched in order. Otherwise it returns 1 when the
-    ''' pattern starts with a wildcard, or else where the first literal piece was found in the text
-    ''' scanned on the final pass. Text after the last piece is never checked, so a match is not
-    ''' tied to the end of strCheck.
+    ''' pattern starts with '*', or else the position in strCheck where the match begins. Text
+    ''' after the last piece is never checked, so a match is not tied to the end of strCheck.
     ''' </summary>
     Public Function ICkMatch(ByRef strCheck As String, ByRef NLookFor As Integer, ByRef strNLookFors() As String) As Integer
             Dim iRet As Integer
@@ -391,6 +390,7 @@ Top:
                         End If
                     End If
                 ElseIf strNLookFors(I) = "?" Then
+                    If I = 1 Then iRet = Len(strCheck) - Len(LookIn) + 1 ' where this try begins in strCheck
                     ' A '?' consumes exactly one character and fails when none is left.
                     If Len(LookIn) > 1 Then
                         LookIn = Mid(LookIn, 2)
@@ -408,7 +408,7 @@ Top:
                             iRet = 0
                             Exit For
                         Else
-                            iRet = KMtch
+                            iRet = KMtch + Len(strCheck) - Len(LookIn) ' in strCheck, not in the text left
                             LookIn = Mid(LookIn, KMtch + LSrch)
                         End If
                     Else
@@ -425,7 +425,8 @@ Top:
                         End If
                     End If
                 End If
-                If I = 1 Then LastLook = LookIn
+                ' After a leading '*' the next try starts one character on, so it cannot repeat this one.
+                If I = 1 Then LastLook = If(strNLookFors(1) = "*", Mid(LookIn, 2), LookIn)
             Next I
             ICkMatch = iRet
     End Function

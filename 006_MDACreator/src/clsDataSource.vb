@@ -12,7 +12,7 @@ Public Class clsDataSource
 
     ''' <summary>
     ''' Opens dsn (a file, or a server's name) and lists its tables in TblofTbls. For a workbook,
-    ''' WorkSheetName is the first sheet listed, without its trailing $.
+    ''' WorkSheetName is the name of its first sheet (GetWorkBookName).
     ''' </summary>
     Public Function OpenDataSource(ByVal typ As eDBType, ByVal dsn As String) As Boolean
         Dim strCnn As String = ""
@@ -40,7 +40,7 @@ Public Class clsDataSource
             cnn = New OleDb.OleDbConnection(strCnn)
             cnn.Open()
             TblofTbls = cnn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, If(typ = eDBType.Oracle, "PROD", Nothing), Nothing, "TABLE"})
-            If typ = eDBType.Excel Then WorkSheetName = TblofTbls.Rows(0)("Table_Name").ToString.Trim("'"c).TrimEnd("$"c)
+            If typ = eDBType.Excel Then GetWorkBookName(dsn)
             bDBOpen = True
         Catch ex As Exception
             MessageBox.Show("Error opening database: " & dsn & vbCrLf & ex.Message, "Database open error.", MessageBoxButtons.OK)
@@ -48,4 +48,14 @@ Public Class clsDataSource
         Cursor.Current = Cursors.Default
         Return bDBOpen
     End Function
+
+    ''' <summary>
+    ''' WorkSheetName = the name of the first worksheet of the workbook, as Excel opens it.
+    ''' </summary>
+    Public Sub GetWorkBookName(ByVal ExcelFile As String)
+        Dim ExcelApp As New Microsoft.Office.Interop.Excel.Application
+        ExcelApp.Workbooks.Open(ExcelFile)
+        WorkSheetName = ExcelApp.Workbooks.Item(1).Worksheets.Item(1).Name
+        ExcelApp.Quit()
+    End Sub
 End Class

@@ -2,7 +2,7 @@
 ' for Mono's System.Data.SqlClient (and so for the OleDb stand-in's SQLOLEDB). Each database is one SQLite file
 ' <name>.sqlite in the data folder; 'master' lists them (sys.databases, master.dbo.sysdatabases) and the T-SQL
 ' the suite sends is turned into SQLite. SQL Server logins only: a Windows login needs a Windows domain.
-' Settings (environment): ETR_SQLSERVER_PORT (default 1433), ETR_SQLSERVER_DIR (default <local app data>/ETR/SqlServer).
+' Settings (environment): ETR_SQLSERVER_PORT (default 1433), ETR_SQLSERVER_DIR (default ~/.etr/sqlserver).
 ' Start: mono bin/Debug/SqlServerStandIn.exe
 Module TdsServer
     Public strDataDir As String
@@ -14,10 +14,15 @@ Module TdsServer
     Sub Main()
         Dim strPort As String = Environment.GetEnvironmentVariable("ETR_SQLSERVER_PORT")
         strDataDir = Environment.GetEnvironmentVariable("ETR_SQLSERVER_DIR")
-        If String.IsNullOrEmpty(strDataDir) Then strDataDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "ETR", "SqlServer")
+        If String.IsNullOrEmpty(strDataDir) Then strDataDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".etr", "sqlserver")
         Directory.CreateDirectory(strDataDir)
         Dim Lsn As New TcpListener(IPAddress.Loopback, If(String.IsNullOrEmpty(strPort), 1433, CInt(strPort)))
-        Lsn.Start()
+        Try
+            Lsn.Start()
+        Catch ex As SocketException
+            Console.WriteLine("SQL Server stand-in: " & Lsn.LocalEndpoint.ToString & " is in use (" & ex.Message & ").")
+            Environment.Exit(1)
+        End Try
         Console.WriteLine("SQL Server stand-in listening on " & Lsn.LocalEndpoint.ToString & ", databases in " & strDataDir)
         Do
             Dim Ses As New clsTdsSession(Lsn.AcceptTcpClient(), Interlocked.Increment(ISpid))
@@ -337,6 +342,15 @@ Public Class clsTdsSession
                 Dim D As New Decimal(BitConverter.ToInt32(B, 0), BitConverter.ToInt32(B, 4), BitConverter.ToInt32(B, 8), P(IPos) = 0, IScale)
                 IPos += L
                 Return CDbl(D)
+            Case &H63, &H23, &H22   ' ntext, text, image (a statement over 4000 characters comes as ntext)
+                IPos += If(T = &H22, 4, 9)   ' max length, collation
+                Dim L As Integer = BitConverter.ToInt32(P, IPos)
+                IPos += 4
+                If L = -1 Then Return DBNull.Value
+                IPos += L
+                If T = &H63 Then Return Encoding.Unicode.GetString(P, IPos - L, L)
+                If T = &H23 Then Return Encoding.GetEncoding(28591).GetString(P, IPos - L, L)
+                Return P.Skip(IPos - L).Take(L).ToArray()
             Case &HE7, &HA7, &HEF, &HAF, &HA5, &HAD   ' (n)varchar, (n)char, varbinary, binary
                 Dim IMax As Integer = BitConverter.ToUInt16(P, IPos)
                 IPos += If(T = &HA5 OrElse T = &HAD, 2, 7)   ' max length, collation
@@ -504,7 +518,8 @@ Public Class clsTdsSession
         Dim Typ(NC - 1), ILen(NC - 1) As Integer
         For I As Integer = 0 To NC - 1
             Dim t As String = Decl(I)
-            Dim V As Object = Rows.Select(Function(r) r(I)).FirstOrDefault(Function(x) x IsNot Nothing AndAlso Not IsDBNull(x))
+            Dim IC As Integer = I
+            Dim V As Object = Rows.Select(Function(r) r(IC)).FirstOrDefault(Function(x) x IsNot Nothing AndAlso Not IsDBNull(x))
             If V IsNot Nothing AndAlso (t = "" OrElse t = "integer" OrElse t = "real" OrElse t = "text" OrElse t = "numeric") Then
                 t = If(TypeOf V Is Long OrElse TypeOf V Is Integer OrElse TypeOf V Is Short OrElse TypeOf V Is Byte, "int",
                     If(TypeOf V Is Double OrElse TypeOf V Is Single OrElse TypeOf V Is Decimal, "float",
