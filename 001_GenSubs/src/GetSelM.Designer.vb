@@ -58,7 +58,7 @@ Partial Class GetSelM
         '
         Me.btnUnSelectAll.Location = New System.Drawing.Point(295, 16)
         Me.btnUnSelectAll.Name = "btnUnSelectAll"
-        Me.btnUnSelectAll.Size = New System.Drawing.Size(81, 20)
+        Me.btnUnSelectAll.Size = New System.Drawing.Size(81, 23)
         Me.btnUnSelectAll.TabIndex = 3
         Me.btnUnSelectAll.Text = "&UnSelect All"
         '
@@ -66,7 +66,7 @@ Partial Class GetSelM
         '
         Me.btnSelectAll.Location = New System.Drawing.Point(202, 16)
         Me.btnSelectAll.Name = "btnSelectAll"
-        Me.btnSelectAll.Size = New System.Drawing.Size(81, 20)
+        Me.btnSelectAll.Size = New System.Drawing.Size(81, 23)
         Me.btnSelectAll.TabIndex = 2
         Me.btnSelectAll.Text = "&Select All"
         '
@@ -123,7 +123,7 @@ Partial Class GetSelM
         '
         Me.btnOK.Location = New System.Drawing.Point(16, 16)
         Me.btnOK.Name = "btnOK"
-        Me.btnOK.Size = New System.Drawing.Size(81, 20)
+        Me.btnOK.Size = New System.Drawing.Size(81, 23)
         Me.btnOK.TabIndex = 4
         Me.btnOK.Text = "&Ok"
         '
@@ -131,7 +131,7 @@ Partial Class GetSelM
         '
         Me.btnCancel.Location = New System.Drawing.Point(109, 16)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(81, 20)
+        Me.btnCancel.Size = New System.Drawing.Size(81, 23)
         Me.btnCancel.TabIndex = 5
         Me.btnCancel.Text = "&Cancel"
         '

@@ -816,6 +816,9 @@ Public Class clsEletabCreator
         Prf = New PrefClass
 
         Prf.DefMDA_DB_Dir = Pref.DefMDA_DB_Dir
+        Prf.MDAccessDir = Pref.MDAccessDir
+        Prf.DefSqlServerServer = Pref.DefSqlServerServer
+        Prf.DefMDADB = Pref.DefMDADB
         Prf.DefMDADBI = Pref.DefMDADBI
 
         Pref.DefSDSDBI.CopyTo(Prf.DefSDSDBI)

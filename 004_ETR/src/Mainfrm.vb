@@ -1,4 +1,4 @@
-Option Explicit On
+﻿Option Explicit On
 
 Imports GenSubs.GSubs, ET.ETSubs, ET.ETGlobals, ET.clsETEleTab, ET.clsEleTabInfo
 Imports ET.clsEleTabs, ET_Creator.frmCreateEletabFromSql, ET_Creator.clsEleTabDBInfo
@@ -32,7 +32,6 @@ Friend Class Mainfrm
     ''' </summary>
     Private Sub Mainfrm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         dgETs.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
-        dgETs.DataSource = bs
 
         tabET.Columns.Add("Element Table Name")
         tabET.Columns.Add("Data Source Type")
@@ -42,6 +41,7 @@ Friend Class Mainfrm
         Call Resiz()
 
         SetMainButtons()
+        dgETs.DataSource = bs   ' bound once bs holds tabET: Mono's grid takes no later change of bs.DataSource
 
         If bShowWelcome = True Then 'Welcome Form
             Dim f As New frmSplash

@@ -60,7 +60,7 @@ Partial Class ExcelExport
         '
         Me.btnUnSelectAll.Location = New System.Drawing.Point(92, 14)
         Me.btnUnSelectAll.Name = "btnUnSelectAll"
-        Me.btnUnSelectAll.Size = New System.Drawing.Size(63, 20)
+        Me.btnUnSelectAll.Size = New System.Drawing.Size(63, 23)
         Me.btnUnSelectAll.TabIndex = 3
         Me.btnUnSelectAll.Text = "&UnSel All"
         '
@@ -68,7 +68,7 @@ Partial Class ExcelExport
         '
         Me.btnSelectAll.Location = New System.Drawing.Point(19, 14)
         Me.btnSelectAll.Name = "btnSelectAll"
-        Me.btnSelectAll.Size = New System.Drawing.Size(63, 20)
+        Me.btnSelectAll.Size = New System.Drawing.Size(63, 23)
         Me.btnSelectAll.TabIndex = 2
         Me.btnSelectAll.Text = "&Select All"
         '
@@ -170,10 +170,10 @@ Partial Class ExcelExport
         '
         'btnHelp
         '
-        Me.btnHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnHelp.Location = New System.Drawing.Point(189, 15)
         Me.btnHelp.Name = "btnHelp"
-        Me.btnHelp.Size = New System.Drawing.Size(63, 20)
+        Me.btnHelp.Size = New System.Drawing.Size(63, 23)
         Me.btnHelp.TabIndex = 4
         Me.btnHelp.Text = "&Help"
         '
@@ -182,7 +182,7 @@ Partial Class ExcelExport
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(116, 15)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(62, 20)
+        Me.btnCancel.Size = New System.Drawing.Size(62, 23)
         Me.btnCancel.TabIndex = 3
         Me.btnCancel.Text = "&Cancel"
         '
@@ -190,7 +190,7 @@ Partial Class ExcelExport
         '
         Me.btnOK.Location = New System.Drawing.Point(42, 15)
         Me.btnOK.Name = "btnOK"
-        Me.btnOK.Size = New System.Drawing.Size(63, 20)
+        Me.btnOK.Size = New System.Drawing.Size(63, 23)
         Me.btnOK.TabIndex = 2
         Me.btnOK.Text = "&OK"
         '
@@ -225,7 +225,7 @@ Partial Class ExcelExport
         '
         Me.chkTotalsOnly.Location = New System.Drawing.Point(220, 361)
         Me.chkTotalsOnly.Name = "chkTotalsOnly"
-        Me.chkTotalsOnly.Size = New System.Drawing.Size(127, 13)
+        Me.chkTotalsOnly.Size = New System.Drawing.Size(127, 14)
         Me.chkTotalsOnly.TabIndex = 19
         Me.chkTotalsOnly.Text = "Output Totals Only"
         '

@@ -196,7 +196,7 @@ Public Class clsPrintGrid
                 ' keeps the same width on every page.
                 iWidth = ev.Graphics.MeasureString(DT.Columns(Icol).Caption & " ", buFont).Width
                 For Each DRow In DT.Rows
-                    iCellWidth = ev.Graphics.MeasureString(DRow(Icol) + " ", bFont).Width
+                    iCellWidth = ev.Graphics.MeasureString(DRow(Icol).ToString & " ", bFont).Width
                     If iCellWidth > iWidth Then
                         ' Width of the cell is greater than current column max
                         ' so widen the column by using this cells width.

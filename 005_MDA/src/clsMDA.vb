@@ -386,12 +386,16 @@ Public Class clsMDA
         DB2.Close()
         ' This restore runs after success, cancel and error alike, and only after the new database
         ' is closed.
+        If bPlus Then   'only bPlus saved the selection and selected all
         For IDimP = 1 To NDim
+            SetZeroSel(IDimP)
             NseSet(IDimP, EleTabs(IDimP).NseCan)
             For ISeP = 1 To Nse(IDimP)
                 IseSet(ISeP, IDimP, EleTabs(IDimP).IseCan(ISeP))
+                IseFSet(EleTabs(IDimP).IseCan(ISeP), IDimP, 1)
             Next
         Next
+        End If
         Return bCancel
     End Function
     Sub EtGetOutRecPlus(ByRef bEnd As Boolean, ByVal IElp() As Integer, ByVal bPlus As Boolean, ByVal ILastOldEle As Integer, ByVal IDim As Integer, ByRef MeasVal As Double)

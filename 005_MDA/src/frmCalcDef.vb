@@ -160,6 +160,7 @@ Public Class frmCalcDef
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         '
+        Close()     'ends the modal dialog first (Mono re-enables frmCalc only then)
         Dispose()
         '
     End Sub
@@ -537,8 +538,12 @@ Public Class frmCalcDef
         LoadShareBaseElements()
     End Sub
     '
-    Private Sub cmbBaseElement_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbBaseElement.SelectedIndexChanged
+    Private Sub cmbBaseElement_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbBaseElement.SelectedIndexChanged, cmbMeasure.SelectedIndexChanged, cmbPDMeasure.SelectedIndexChanged, cmbPDBaseElement.SelectedIndexChanged
         CreateCalcTitle()
+    End Sub
+    '
+    Private Sub cmbPDDim_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbPDDim.SelectedIndexChanged
+        LoadPDBaseElements()
     End Sub
     '
     Private Sub cmbAccumDim_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbAccumDim.SelectedIndexChanged

@@ -310,8 +310,8 @@ Partial Public Class clsMDABuilder
         If bAddMeasureDim Then Nd = NDim - 1
         Dim N2 As Integer = 0
         For I = 1 To Nd
-            ' With option 3 the dimension field is sorted before its attributes; otherwise it
-            ' comes after them.
+            ' With option 3 the dimension fields are sorted before all attributes (which may
+            ' have several values per element); otherwise each comes after its attributes.
             If IDimensionalAttributesOption = 3 Then
                 If bPossAttr(IDimFld(I)) Then
                     N2 = N2 + 1
@@ -319,6 +319,8 @@ Partial Public Class clsMDABuilder
                     bPossAttr(IDimFld(I)) = False
                 End If
             End If
+        Next I
+        For I = 1 To Nd
             For J = 1 To NAttrSel(I)
                 If bPossAttr(AttrSel(J, I)) = True Then
                     N2 = N2 + 1

@@ -39,8 +39,8 @@ Public Class frmMDAExample
         AddButton(Bar, "Excel (dimension)", Sub() MDAx.EleTabs(cmbDim.SelectedIndex + 1).ExportExcel())
         AddButton(Bar, "Grid dimensions...", AddressOf ChooseGridDims)
         Bar.SetFlowBreak(Bar.Controls(Bar.Controls.Count - 1), True)
-        AddButton(Bar, "Excel (grid)", Sub() Call New ExcelExport2().OutputExcel2(MDAx.Name, dgv, dgv.Columns.Count, dgv.Rows.Count))
-        AddButton(Bar, "Print grid", Sub() Call New clsPrintGrid().Print(MDAx.Name, CType(dgv.DataSource, DataTable)))
+        AddButton(Bar, "Excel (grid)", Sub() Call New ExcelExport2().OutputExcel2(GridTitle(), dgv, dgv.Columns.Count, dgv.Rows.Count))
+        AddButton(Bar, "Print grid", Sub() Call New clsPrintGrid().Print(GridTitle(), CType(dgv.DataSource, DataTable)))
         Bar.Controls.Add(New Label With {.Text = "New element:", .AutoSize = True})
         Bar.Controls.Add(txtNewEle)
         AddButton(Bar, "Copy (DbCopy2NewMDA)...", Sub() CopyMDA(False))
@@ -165,22 +165,26 @@ Public Class frmMDAExample
         Next
     End Sub
 
+    Private Function GridTitle() As String
+        Return IO.Path.GetFileNameWithoutExtension(MDAx.FullName)
+    End Function
+
     Private Sub dgv_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
         Dim V As Double = CDbl(dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
         MDAx.DbWriteByPos(RowIEP(e.RowIndex), V)
     End Sub
 
     ' Job 23: the selection (and the new element, if one is typed, added to the chosen dimension) into a
-    ' new database of the same kind.
+    ' new Access or SQL Server database.
     Private Sub CopyMDA(ByVal bBuilder As Boolean)
         Dim DBI As clsDBAccessInfo
-        If MDAx.DB.DBI.IDatabaseType = 1 Then
+        If MessageBox.Show("Into a SQL Server database? (No: into an Access file)", "Copy to a new MDA database", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+            DBI = AskSqlServer("New SQL Server MDA database", "MDACopy")
+            If DBI Is Nothing Then Exit Sub
+        Else
             Dim Dlg As New SaveFileDialog With {.Filter = "MDA database (*.mdb)|*.mdb", .OverwritePrompt = False}
             If Dlg.ShowDialog <> DialogResult.OK Then Exit Sub
             DBI = New clsDBAccessInfo With {.strDbFile = Dlg.FileName}
-        Else
-            DBI = AskSqlServer("New SQL Server MDA database", MDAx.DB.DBI.strDatabase & "_Copy")
-            If DBI Is Nothing Then Exit Sub
         End If
         Dim IDim As Integer = cmbDim.SelectedIndex + 1, bPlus As Boolean = txtNewEle.Text <> ""
         If bBuilder And bPlus Then
