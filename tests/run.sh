@@ -5,10 +5,11 @@ set -eo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ETR.slnx -nologo -v q -clp:ErrorsOnly
 export MONO_IOMAP=all HOME="${HOME:-/root}"
-export ETR_SQLSERVER_DIR="${ETR_SQLSERVER_DIR:-$(mktemp -d)}"
+[ -n "${ETR_SQLSERVER_DIR:-}" ] || { export ETR_SQLSERVER_DIR="$(mktemp -d)"; tmpdir=$ETR_SQLSERVER_DIR; }
+trap '[ -z "${tmpdir:-}" ] || rm -rf "$tmpdir"' EXIT
 if [ -f bin/Debug/SqlServerStandIn.exe ]; then
     mono bin/Debug/SqlServerStandIn.exe & server=$!
-    trap 'kill $server 2>/dev/null || true' EXIT
+    trap 'kill $server 2>/dev/null || true; wait $server 2>/dev/null || true; [ -z "${tmpdir:-}" ] || rm -rf "$tmpdir"' EXIT
     sleep 2
 fi
 xvfb-run -a mono bin/Debug/ETRTests.exe "$@"

@@ -11,7 +11,7 @@ Public Class GSubs
         Dim Pos As Integer
         Pos = Len(InputFile)
         Do While Pos >= 1
-            If Middl(InputFile, Pos, 1) = "\" Then
+            If Middl(InputFile, Pos, 1) = "\" Or Middl(InputFile, Pos, 1) = "/" Then   ' "/" separates the paths Mono's file dialogs give
                 InputDir = Mid(InputFile, 1, Pos)
                 InputName = Middl(InputFile, Pos + 1, Len(InputFile) - Pos)
                 Exit Do

@@ -59,7 +59,7 @@ Public Class frmCreateEletabFromSql
             cmbTable.Enabled = False
         End If
 
-        If cmbTable.Items.Count > 0 Then
+        If cmbTable.Items.Count > 0 And IEdit = 0 Then   ' an edit keeps the table's own Sql
             cmbTable.SelectedIndex = 0
             Combo1Change()
         End If
@@ -68,7 +68,7 @@ Public Class frmCreateEletabFromSql
 
 #Region "Combo1"
 
-    Sub Combo1Change()
+    Sub Combo1Change() Handles cmbTable.SelectedIndexChanged
 
         If etCreater.ds.dsInfo.IDatabaseType = MDGenSubs.enumDatabaseType.edtExcel2007OrNewerworkbook Then
             txtSql.Text = "Select * From [" & etCreater.ds.WorkSheetName & "$]"

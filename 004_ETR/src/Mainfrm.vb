@@ -1,4 +1,4 @@
-﻿Option Explicit On
+Option Explicit On
 
 Imports GenSubs.GSubs, ET.ETSubs, ET.ETGlobals, ET.clsETEleTab, ET.clsEleTabInfo
 Imports ET.clsEleTabs, ET_Creator.frmCreateEletabFromSql, ET_Creator.clsEleTabDBInfo
@@ -542,7 +542,7 @@ Friend Class Mainfrm
         ' The table is presented again only when the edit is confirmed. The grid is rebuilt either
         ' way.
         If dlgres = Windows.Forms.DialogResult.OK Then
-            et.Present(1)
+            EtCreator.et.Present(1)   ' the edit replaced et in ETabs by the table it made
         End If
         SetMainButtons()
 

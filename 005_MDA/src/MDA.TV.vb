@@ -236,8 +236,8 @@ Public Class clsPrintGrid
             Cpos = iLeft
             For Icol = 0 To IStopCol
                 If Icol = 0 Or Icol >= IStartCol Then
-                    cCellWidth = tabs(Icol) - ev.Graphics.MeasureString(DT.Rows(iRow)(Icol), aFont).Width
-                    ev.Graphics.DrawString(DT.Rows(iRow)(Icol), aFont, Brushes.Black, Cpos + cCellWidth, iPos)
+                    cCellWidth = tabs(Icol) - ev.Graphics.MeasureString(DT.Rows(iRow)(Icol).ToString, aFont).Width
+                    ev.Graphics.DrawString(DT.Rows(iRow)(Icol).ToString, aFont, Brushes.Black, Cpos + cCellWidth, iPos)
                     Cpos = Cpos + tabs(Icol)
                 End If
             Next

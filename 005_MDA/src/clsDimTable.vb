@@ -58,7 +58,7 @@ Public Class clsDimTable   'Dimension Table
                         GSubs.AddBraket(DimTit & "_ID") & "=" & ID.ToString
         Dr = DB.GenGetReader(strSql)
         Dr.Read()
-        Dim EleTit As String = Dr(GSubs.AddBraket(DimTit))
+        Dim EleTit As String = Dr(DimTit)
         Dr.Close()
         Return EleTit
     End Function
@@ -70,7 +70,7 @@ Public Class clsDimTable   'Dimension Table
                         GSubs.AddBraket(DimTit & "_ID") & "=" & IRec.ToString
         Dr = DB.GenGetReader(strSql)
         Dr.Read()
-        Dim Atr As String = Dr(GSubs.AddBraket(Attribute))
+        Dim Atr As String = Dr(Attribute)
         Dr.Close()
         Return Atr
     End Function

@@ -1130,6 +1130,7 @@ Public Class frmCalcDef
         EleTab.bSaveHierInfo = True
         EleTab.bMDABtnVisible = False
         EleTab.IDimNumber = Selat.IDimNumber
+        EleTab.IDBTyp = Selat.IDBTyp
         Dim NTblFlds As Integer = SelCalcEleTable.Columns.Count
         ReDim varPrevColHeadings(1)
         ' Heading arrays are 1-based and slot 0 is left unused.

@@ -90,7 +90,7 @@ Public Class frmMDAExample
 
     Private Function AskSqlServer(ByVal strTitle As String, ByVal strDb As String) As clsDBAccessInfo
         Dim strPort As String = Environment.GetEnvironmentVariable("ETR_SQLSERVER_PORT")
-        Dim S As String = InputBox("Server;Database;Username;Password (SQL Server login)", strTitle,
+        Dim S As String = InputBox("Server;Database;User;Password", strTitle,
                                    "127.0.0.1," & If(String.IsNullOrEmpty(strPort), "1433", strPort) & ";" & strDb & ";sa;sa")
         If S = "" Then Return Nothing
         Dim P() As String = (S & ";;;").Split(";"c)
