@@ -428,7 +428,7 @@ Public Class EtrJobsTests
                     Try
                         Item.PerformClick()
                     Catch ex As ComponentModel.Win32Exception
-                        ' Mono 6.8 hands no URL to xdg-open (mono/mono#19836): the call itself is the job here.
+                        ' Mono 6.8 hands no URL to xdg-open: the call itself is the job here.
                         Assert.Contains("Process.Start", ex.StackTrace)
                     End Try
                 Next
