@@ -532,7 +532,6 @@ Public Class clsEletabCreator
                     Case KeyWordsI(28) 'MDADatabase
                         et.MDABuilder.MDAOutDBI.strDbFile = Valu
                         et.MDABuilder.MDAOutDBI.strDatabase = Valu
-                        et.MDABuilder.MDAOutDBI.strDbFile = Valu
                     Case KeyWordsI(29) 'MDADims
                         LineCntr = LineCntr + 1
                         If LineCntr = 1 Then
