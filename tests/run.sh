@@ -12,4 +12,5 @@ if [ -f bin/Debug/SqlServerStandIn.exe ]; then
     trap 'kill $server 2>/dev/null || true; wait $server 2>/dev/null || true; [ -z "${tmpdir:-}" ] || rm -rf "$tmpdir"' EXIT
     sleep 2
 fi
-xvfb-run -a mono bin/Debug/ETRTests.exe "$@"
+# -noreset: Xvfb would otherwise reset as each test process closes its connection, and the next one could find no display.
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono bin/Debug/ETRTests.exe "$@"
