@@ -470,10 +470,10 @@ F0:     Dim Dir As String = DDirI, I As Integer, Val As Double, IL As Integer, J
 
         DirctyTemp = DirectoryI
 
-        'Trim trailing backslash char, if it exists, EXCEPT if X: (root)
+        'Trim trailing backslash (or "/") char, if it exists, EXCEPT if X: (root)
 
         If Len(DirctyTemp) > 1 Then
-            If Right(DirctyTemp, 2) <> ":\" And Right(DirctyTemp, 1) = "\" Then
+            If Right(DirctyTemp, 2) <> ":\" And (Right(DirctyTemp, 1) = "\" Or Right(DirctyTemp, 1) = "/") Then
                 DirctyTemp = Mid(DirctyTemp, 1, Len(DirctyTemp) - 1)
             End If
         End If

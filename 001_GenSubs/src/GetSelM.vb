@@ -31,8 +31,9 @@ Public Class GetSelM
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Callers read ICancel = 1 as cancel, since DialogResult is not set here.
+        ' Callers read ICancel = 1 as cancel; DialogResult ends ShowDialog, as OK's does.
         ICancel = 1
+        DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 

@@ -631,7 +631,7 @@ Public Class clsEletabCreator
                                 vbCrLf & vbCrLf & "Default Savefile Directory will be changed to the Application Startup Directory:" _
                                 & vbCrLf & vbCrLf & Application.StartupPath, "Default Savefile Folder Does not Exist.", MessageBoxButtons.OK)
                 Pref.DefEtdDir = Application.StartupPath
-                EtDeffile = Pref.DefEtdDir & fileIn
+                EtDeffile = Pref.DefEtdDir & "\" & fileIn
                 Exit Sub
             End If
             '//Delete EtDeffile if it already exists

@@ -23,6 +23,7 @@ Public Class frmDBSelector
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnSelect.Click
         bReadEtDef = False
         ds.dsInfo.Clear()
+        ds.Dbo.CloseDB()        ' the cleared source no longer counts as open
         If rbSaveFile.Checked = True Then
             MDGenSubs.GSubs.GetFileName(Pref.DefEtdDir, EtDeffile, "Select Element Table Definition File to Open", "Element Table Defs (*.etd)|*.etd|All Files (*.*)|*.*")
             ' The dialog closes only when a non-blank definition file name comes back; otherwise

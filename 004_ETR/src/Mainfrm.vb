@@ -623,6 +623,8 @@ Friend Class Mainfrm
         If Len(EtDeffile) = 0 Then Exit Sub
         EtCreator.EtDeffile = EtDeffile
         EtCreator.ReadEtdSavefile(ETabs)
+        SetMainButtons()
+        If ETabs.Count > 0 Then Call ShowEt()
     End Sub
 
     Private Sub tsbSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbSave.Click

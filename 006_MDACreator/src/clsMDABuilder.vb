@@ -614,6 +614,9 @@ Partial Public Class clsMDABuilder
                 bEnd = False
                 Do While Not bEnd
                     TableGetOutRec(bEnd)
+                    ' A cancel seen while reading writes nothing more.
+                    FillMDAAccessTables = fShwStat.INTERUPT
+                    If FillMDAAccessTables Then Exit Do
 
                     For J = 1 To NElmt(NDim)
                         IElp(NDim) = J
@@ -726,6 +729,8 @@ Partial Public Class clsMDABuilder
                 bEnd = False
                 Do While Not bEnd
                     TableGetOutRec(bEnd)
+                    FillMDASSTables = fShwStat.INTERUPT
+                    If FillMDASSTables Then Exit Do
                     For J = 1 To NElmt(NDim)
                         IElp(NDim) = J
                         If MeasVal(J) <> 0 Then

@@ -113,6 +113,7 @@ Namespace System.Data.OleDb
             End Try
             Dim T As Type = m_Types(ordinal)
             If V Is Nothing OrElse TypeOf V Is DBNull Then Return DBNull.Value
+            If T Is GetType(Double) AndAlso TypeOf V Is Single Then Return m_Rdr.GetDouble(ordinal)    'the 8-byte REAL SQLite holds
             If V.GetType() Is T Then Return V
             Try
                 If T Is GetType(DateTime) AndAlso TypeOf V Is String Then Return DateTime.Parse(CStr(V), CultureInfo.InvariantCulture)

@@ -237,14 +237,23 @@ Public Class EtrJobsTests
     <Fact>
     Public Sub Job3_AccessTableFromTheSqlForm_ItsRowInTheGrid_ItsMenu()
         Run(Sub()
-                PickFile("rbAccess", MakeDb("Sales.mdb"))
+                Dim strDb As String = MakeDb("Sales.mdb")
+                Acts("DialogForm") = Sub(d) Ctls(d).OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
+                Acts("frmDBSelector") = Sub(f)
+                                            Dim s As frmDBSelector = CType(f, frmDBSelector)
+                                            s.rbAccess.Checked = True
+                                            s.btnSelect.PerformClick()      ' the file dialog cancelled: the Add dialog stays up
+                                            Assert.Equal(DialogResult.None, s.DialogResult)
+                                            Acts.Remove("DialogForm") : FileNames.Enqueue(strDb)
+                                            s.btnSelect.PerformClick()
+                                        End Sub
                 SqlForm("Customers", "Cust")
-                StartEtr()
+                StartEtr(1, MakeDb("Earlier.mdb"))
                 Assert.Equal("Select * From Customers", Sqls.Single())
                 Assert.Equal("Cust;Access;" & strDir & "/;Sales.mdb", Grid())
                 Assert.Equal("Anders|Blauer|Chop-suey", Menus.Single())
             End Sub)
-        Assert.Equal("frmSplash,frmDBSelector,DialogForm,frmCreateEletabFromSql,SelMenuS,Save the Element Table Definition?", String.Join(",", Shown.Take(6)))
+        Assert.Equal("frmSplash,frmDBSelector,DialogForm,DialogForm,frmCreateEletabFromSql,SelMenuS,Save the Element Table Definition?", String.Join(",", Shown.Take(7)))
     End Sub
 
     <Fact>
@@ -393,7 +402,8 @@ Public Class EtrJobsTests
                     .bUseETSortAtrs = True : .bAddMeasureDim = False : .MDAOutDBI.IDatabaseType = 1 : .MDAOutDBI.strDbFile = Path.Combine(strDir, "Out.mdb")
                 End With
                 Dim strSettings As String = Settings(et)
-                Dim strA As String = Path.Combine(strDir, "a.etd"), strB As String = Path.Combine(strDir, "b.etd")
+                Dim strA As String = Path.Combine(Directory.CreateDirectory(Path.Combine(strDir, "etd")).FullName, "a.etd")   ' into an empty folder
+                Dim strB As String = Path.Combine(strDir, "b.etd")
                 FileNames.Enqueue(strA) : Frm.btnSave.PerformClick()         ' the Save button always asks for the file
                 File.Delete(strA)
                 Frm.SaveToolStripMenuItem.PerformClick()                         ' Save: the same file again
@@ -401,9 +411,13 @@ Public Class EtrJobsTests
                 Assert.Equal(File.ReadAllText(strA), File.ReadAllText(strB))
                 Frm.btnDeleteAll.PerformClick()
                 FileNames.Enqueue(strB) : Frm.OpenToolStripMenuItem.PerformClick()
-                Assert.Equal("Cust;Access;" & strDir & "/;Sales.mdb|Products;Excel;" & strDir & "/;Products.xlsx", Grid())
+                Dim strGrid As String = Grid()
+                Assert.Equal("Cust;Access;" & strDir & "/;Sales.mdb|Products;Excel;" & strDir & "/;Products.xlsx", strGrid)
                 Assert.Equal(strSettings, Settings(ETabs.Item("Cust")))
                 Assert.Equal("Aniseed Syrup|Chai|Chang", Menus.Last())
+                Frm.btnDeleteAll.PerformClick()
+                FileNames.Enqueue(strB) : Frm.tsbOpen.PerformClick()            ' the toolbar's Open
+                Assert.Equal(strGrid, Grid())
                 Frm.Close()
                 Assert.Equal(File.ReadAllText(strB), File.ReadAllText(Path.Combine(strDir, "Last ETR.etd")))
             End Sub)

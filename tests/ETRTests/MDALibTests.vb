@@ -230,6 +230,20 @@ Public Class MDALibTests
     ' ----- Rules
 
     <Fact>
+    Public Sub GetSelm_Cancel_ReturnsIRtn1_ItsWindowTakesInputAgain()
+        Dim Ele() As String = {"", "Region", "Product"}
+        Dim ISef(2), ISe(2), NSel, IRtn As Integer, NEle As Integer = 2
+        Dim Owner As New Form
+        Run(Sub()
+                Owner.Show()
+                Owner.Activate()
+                GenSubs.GSubs.GetSelm(Ele, ISef, NEle, "Dimensions", NSel, ISe, IRtn)
+            End Sub, Sub(f) ModalDriver.Click(f, "btnCancel"))
+        Assert.Equal("1|0", IRtn & "|" & NSel)
+        Assert.True(Owner.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub CalculationTypes_OnKnownNumbers()
         Run(Sub()
                 Dim MDAx As clsMDA = OpenMDA(MakeMDA())

@@ -19,14 +19,14 @@ Public Class MdaOutTests
 
     ''' <summary>Sales: ID, Region, Product, Manager, Yr, Sales, Units, Colour, Rating.</summary>
     Private Shared ReadOnly Rows As Object()() = {
-        New Object() {1, "East", "Apples", "Ann", "2020", 10.5, 3, "red", "4"}, New Object() {2, "East", "Pears", "Ann", "2020", 4.0, 1, "green", "NA"},
+        New Object() {1, "East", "Apples", "Ann", "2020", 10.5, 3, "red", "4"}, New Object() {2, "East", "Pears", "Ann", "2020", 4.2, 1, "green", "NA"},
         New Object() {3, "West", "Apples", "Bob", "2020", 7.0, 2, "red", "2"}, New Object() {4, "West", "Apples", "Bob", "2021", 8.0, 2, "red", "ND"},
         New Object() {5, "East", "Apples", "Ann", "2021", 11.0, 4, "green", "Y"}, New Object() {6, "North", "Pears", "Cy", "2021", 2.5, 1, "yellow", "N"},
         New Object() {7, "East", "Apples", "Ann", "2020", 1.5, 1, "green", "3"}}
 
     ''' <summary>The Numbers of Sales by Region, Product, Yr and the measures Sales, Units, Rating.</summary>
     Private Const strNumbers As String = "Numbers: 1:1.1.1.1=12 2:1.1.1.2=4 3:1.1.1.3=7 4:1.1.2.1=11 5:1.1.2.2=4 6:1.1.2.3=1 " &
-        "7:1.2.1.1=4 8:1.2.1.2=1 9:1.2.1.3=-128NA 22:2.2.2.1=2.5 23:2.2.2.2=1 25:3.1.1.1=7 26:3.1.1.2=2 27:3.1.1.3=2 " &
+        "7:1.2.1.1=4.2 8:1.2.1.2=1 9:1.2.1.3=-128NA 22:2.2.2.1=2.5 23:2.2.2.2=1 25:3.1.1.1=7 26:3.1.1.2=2 27:3.1.1.3=2 " &
         "28:3.1.2.1=8 29:3.1.2.2=2 30:3.1.2.3=-256NA"
 
     ''' <summary>
@@ -121,7 +121,7 @@ Public Class MdaOutTests
         c.Init(New ET_Creator.clsPref)
         c.ds.dsInfo.IDBTyp = Global.ET.eDBType.Access : c.ds.dsInfo.gDSN = strFile
         Assert.True(c.ds.OpenDataSource())
-        Call New OleDb.OleDbCommand("CREATE TABLE Sales (ID Integer, Region Text(10), Product Text(10), Manager Text(10), Yr Text(4), Sales Double, Units Integer, Colour Text(10), Rating Text(4))", c.ds.cnn).ExecuteNonQuery()
+        Call New OleDb.OleDbCommand("CREATE TABLE Sales (ID Integer, Region Text(10), Product Text(10), Manager Text(10), Yr Text(4), Sales REAL, Units Integer, Colour Text(10), Rating Text(4))", c.ds.cnn).ExecuteNonQuery()
         For Each Row As Object() In Rows
             Dim cmd As New OleDb.OleDbCommand("INSERT INTO Sales VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", c.ds.cnn)
             For Each v As Object In Row : cmd.Parameters.AddWithValue("p", v) : Next
@@ -355,6 +355,24 @@ Public Class MdaOutTests
         Finally
             Directory.Delete(strDir, True)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelInTheProgressWindow_WhileTheNumbersAreRead_WritesNothingMore()
+        strOut = Path.Combine(strDir, "Out.mdb") : strDims = "Region,Product" : strMeas = "Qty,Cost"
+        Dim b As New clsMDABuilder, dt As DataTable = Tab("Region,Product,Qty#,Cost#")
+        For I As Integer = 1 To 50 : dt.Rows.Add("R" & I, "x", I, I) : Next
+        ' Cancel is pressed as the progress window takes input while a group after the first is read.
+        Dim Tmr As New Timer With {.Interval = 1}
+        AddHandler Tmr.Tick, Sub()
+                                 If Environment.StackTrace.Contains("TableGetOutRec") AndAlso b.fShwStat.lblNumCopied.Text <> "1" Then b.fShwStat.btnCancel.PerformClick()
+                             End Sub
+        Tmr.Start()
+        Assert.False(Build(dt, b))
+        Tmr.Dispose()
+        Assert.Equal({"frmMDABuilder", "MDA Build Cancelled."}, Log)
+        Assert.False(File.Exists(strOut))
+        Directory.Delete(strDir, True)
     End Sub
 
     <Fact>

@@ -11,13 +11,18 @@ Public Class StartTests
         Assert.Equal(Runs + 1, CInt(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\\Fabrikam Software\\ETR").GetValue("Runs")))
 
         Pref.PreferencesFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".txt")
-        Using driver As New ModalDriver()
+        Dim strVersion As String = ""
+        Using driver As New ModalDriver(Sub(f)
+                                            If TypeOf f Is frmSplash Then strVersion = CType(f, frmSplash).lblVersion.Text
+                                            f.Close()
+                                        End Sub)
             Dim frm As New Mainfrm
             frmMain = frm
             frm.Show()
             frm.Close()
             Assert.Equal({"frmSplash", "frmPreferences", "frmDBSelector"}, driver.Shown.Take(3).ToArray())
         End Using
+        Assert.Equal("Version 1.0.0 (Limited Version)", strVersion)
     End Sub
 
 End Class
