@@ -240,6 +240,7 @@ Public Class clsPref
             Pref.SetDefaultFolderNames()
         End If
         Pref.ShowDialog()
+        Pref.Dispose()      ' as the welcome form is: Mono's finalizer of an undisposed dialog can end the program
     End Sub
     Sub Write()
 
