@@ -110,6 +110,7 @@ Public Class clsDataSource
       If Not FileExists(strDBFile) Then
         Return False
       End If
+      dsInfo.gDSN = strDBFile                ' the file chosen instead is the source
     End If
     FileParts(strDBFile, DbDir, DbFile)
 

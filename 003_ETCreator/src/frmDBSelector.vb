@@ -24,6 +24,7 @@ Public Class frmDBSelector
         bReadEtDef = False
         ds.dsInfo.Clear()
         ds.Dbo.CloseDB()        ' the cleared source no longer counts as open
+        Me.btnUseCurrent.Enabled = ds.Dbo.bDBOpen
         If rbSaveFile.Checked = True Then
             MDGenSubs.GSubs.GetFileName(Pref.DefEtdDir, EtDeffile, "Select Element Table Definition File to Open", "Element Table Defs (*.etd)|*.etd|All Files (*.*)|*.*")
             ' The dialog closes only when a non-blank definition file name comes back; otherwise
@@ -85,7 +86,7 @@ Public Class frmDBSelector
 
     Private Sub DBSelector_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Label1.Text = ds.strCurDataSource
-        ' Use Current works only if a source was already open when the form loaded.
+        ' Use Current works only while a source is open: when the form loads, and until Select clears it.
         Me.btnUseCurrent.Enabled = ds.Dbo.bDBOpen
     End Sub
 

@@ -244,6 +244,7 @@ Public Class EtrJobsTests
                                             s.rbAccess.Checked = True
                                             s.btnSelect.PerformClick()      ' the file dialog cancelled: the Add dialog stays up
                                             Assert.Equal(DialogResult.None, s.DialogResult)
+                                            Assert.False(s.btnUseCurrent.Enabled)           ' Select closed the earlier source
                                             Acts.Remove("DialogForm") : FileNames.Enqueue(strDb)
                                             s.btnSelect.PerformClick()
                                         End Sub
@@ -254,6 +255,20 @@ Public Class EtrJobsTests
                 Assert.Equal("Anders|Blauer|Chop-suey", Menus.Single())
             End Sub)
         Assert.Equal("frmSplash,frmDBSelector,DialogForm,DialogForm,frmCreateEletabFromSql,SelMenuS,Save the Element Table Definition?", String.Join(",", Shown.Take(7)))
+    End Sub
+
+    <Fact>
+    Public Sub Job3_AccessFileNotFound_AnotherChosen_IsTheTablesSource()
+        Run(Sub()
+                PickFile("rbAccess", Path.Combine(strDir, "Missing.mdb"))
+                FileNames.Enqueue(MakeDb("Sales.mdb"))
+                Acts("MessageBoxForm") = Sub(f) f.DialogResult = If(f.Text = "Data Source File not found.", DialogResult.Yes, DialogResult.No)
+                SqlForm("Customers", "Cust")
+                StartEtr()
+                Assert.Equal("Cust;Access;" & strDir & "/;Sales.mdb", Grid())
+                Assert.Equal("Anders|Blauer|Chop-suey", Menus.Single())
+            End Sub)
+        Assert.Equal("frmSplash,frmDBSelector,DialogForm,Data Source File not found.,DialogForm,frmCreateEletabFromSql", String.Join(",", Shown.Take(6)))
     End Sub
 
     <Fact>
