@@ -364,8 +364,8 @@ Public Class GSubs
         ' after decimal point
         ' X must be less than < 1.0E16
 
-        Dim V1 As Integer = CInt(X * 10 ^ NDP)
-        If NDP = 0 Then Return (Trimn(V1))
+        Dim V1 As Long = CLng(X * 10 ^ NDP)
+        If NDP = 0 Then Return (Trim(Str(V1)))
 
         Dim V As Double = V1 / 10 ^ NDP
         Dim out As String = Trim(Str(V))
@@ -409,7 +409,7 @@ F0:     Dim J, LL As Integer
         If J > 1 Then INDRIVE = Left(SPEC, J) : LL = LL - J : SPEC = Right(SPEC, LL)
         J = InStrRL(SPEC, "\") ' check rightmost
         If J Then INPATH = Left(SPEC, J) : LL = LL - J : SPEC = Right(SPEC, LL)
-        J = InStr(SPEC, ".") ' rest is file and maybe extension
+        J = InStrRev(SPEC, ".") ' rest is file and maybe extension
         If J > 0 Then
             INNAME = Left(SPEC, J - 1) : INEXT = Right(SPEC, 1 + LL - J) ' the LL is kept for clarirty
         Else
@@ -480,7 +480,7 @@ F0:     Dim Dir As String = DDirI, I As Integer, Val As Double, IL As Integer, J
 
         On Error GoTo DirNotThere
         Dummy = Dir(DirctyTemp, FileAttribute.Directory)
-        If Dummy = "" Then Validate = 0
+        If Dummy = "" Or Not System.IO.Directory.Exists(DirctyTemp) Then Validate = 0
         On Error GoTo 0
         Return (Validate)
 
@@ -586,7 +586,7 @@ FD0:    Dim strOutput As String = "", strTemp As String, Pos As Integer
         Dim StartTime As Date = #1/1/1998#, ID As Integer
         ID = CInt(DateDiff(DateInterval.Second, StartTime, Now))
         Randomize() : Dim RndVal As Single = Rnd()
-        Dim Rndn As Integer = CInt(RndVal)
+        Dim Rndn As Integer = CInt(Int(CDbl(RndVal) * GenVals.MaxLng))
         Return (Hex(ID Or hBit) & Hex(Rndn Or hBit))
 
     End Function
@@ -800,7 +800,7 @@ F0:
         Dim Val As Integer
         Try
             If IsNumeric(s) Then
-                Return (Convert.ToInt32(s))
+                Return (CInt(CDbl(s)))
             Else
                 Return (0)
             End If
