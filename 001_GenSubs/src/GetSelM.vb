@@ -89,7 +89,7 @@ Public Class GetSelM
             ISe(i) = ISei(i)
             clbColumns.Items.Add(Ele(i), False)
         Next
-        If NEle = 0 Then
+        If NSel = 0 Then
             For i = 1 To NEle
                 clbColumns.SetItemChecked(i - 1, True)
             Next

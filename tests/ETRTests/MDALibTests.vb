@@ -216,15 +216,17 @@ Public Class MDALibTests
     <Fact>
     Public Sub Job24_GetSelm_ReturnsTheTickedItemsInTickOrder()
         Dim Ele() As String = {"", "Region", "Product", "Measures"}
-        Dim ISef(3), ISe(3), NSel, IRtn As Integer, NEle As Integer = 3
+        Dim ISef(3), ISe(3), NSel, IRtn, NPreTicked As Integer, NEle As Integer = 3
         Run(Sub() GenSubs.GSubs.GetSelm(Ele, ISef, NEle, "Dimensions", NSel, ISe, IRtn),
             Sub(f)
                 Dim clb As CheckedListBox = CType(f.Controls.Find("clbColumns", True)(0), CheckedListBox)
+                NPreTicked = clb.CheckedItems.Count     ' no earlier selection: all come ticked
+                ModalDriver.Click(f, "btnUnSelectAll")
                 clb.SetItemChecked(2, True)
                 clb.SetItemChecked(0, True)
                 ModalDriver.Click(f, "btnOK")
             End Sub)
-        Assert.Equal("0|2|3,1|1,0,1", IRtn & "|" & NSel & "|" & ISe(1) & "," & ISe(2) & "|" & ISef(1) & "," & ISef(2) & "," & ISef(3))
+        Assert.Equal("3|0|2|3,1|1,0,1", NPreTicked & "|" & IRtn & "|" & NSel & "|" & ISe(1) & "," & ISe(2) & "|" & ISef(1) & "," & ISef(2) & "," & ISef(3))
     End Sub
 
     ' ----- Rules
