@@ -150,10 +150,10 @@ Friend Class TitSrch
             End If
             '
             nWildCrd = 1
-            ' Pieces go in slots 1 to 10, and a pattern that splits into more than 10 pieces
-            ' raises an index error. Without wildcards the whole text is the single piece, which
+            ' Pieces go in slots from 1 on, with one slot for each character of the search
+            ' text. Without wildcards the whole text is the single piece, which
             ' makes ICkMatch a plain substring search.
-            Dim strWildCrd(10) As String
+            Dim strWildCrd(LenSrch) As String
             '
             strWildCrd(1) = SrchStr
             '
@@ -224,9 +224,9 @@ Friend Class TitSrch
                         IAftrWord = 0
                         If KCkMatch <= 0 Then Exit Do
                         L = Len(ToSrchStr)
-                        If KCkMatch = 1 Then IK = 1
+                        If KCkMatch = 1 And Len(ToSrchStr) = Len(SrchIn) Then IK = 1
                         ' A match ending at the last character counts as ending a word, just as a
-                        ' match at position 1 counts as starting one. The length used is that of
+                        ' match at the start of the entry counts as starting one. The length used is that of
                         ' the typed text, including any wildcard characters.
                         If KCkMatch = L - LenSrch + 1 Then IAftrWord = 1
                         '
@@ -259,11 +259,11 @@ Friend Class TitSrch
                         ' Now we search for another occurence
                         '
                         If KCkMatch + LenSrch >= L Then Exit Do 'We are done
-                        ' Skips the match and the one character after it, which was already tested
-                        ' as the word end. Example: in "CATS CAT" the search "CAT" fails at 1
-                        ' because "S" follows. It continues with " CAT" and matches at 2, with the
+                        ' Skips the match but keeps the character after it, so it can be tested
+                        ' as the one before the next match. Example: in "CATS CAT" the search "CAT" fails at 1
+                        ' because "S" follows. It continues with "S CAT" and matches at 3, with the
                         ' space before it.
-                        ToSrchStr = Mid(ToSrchStr, KCkMatch + LenSrch + 1)
+                        ToSrchStr = Mid(ToSrchStr, KCkMatch + LenSrch)
                         '
                     Loop
                 End If
@@ -378,9 +378,9 @@ Friend Class TitSrch
 Top:
             For I = 1 To NLookFor
                 ' A '*' consumes nothing itself. It moves the scan to the first occurrence of the
-                ' next piece, which that piece then consumes. A trailing '*' does nothing.
+                ' next literal piece, which that piece then consumes. A trailing '*' or one before a '?' does nothing.
                 If strNLookFors(I) = "*" Then
-                    If I < NLookFor Then
+                    If I < NLookFor AndAlso strNLookFors(I + 1) <> "?" Then
                         KMtch = InStr(LookIn, (strNLookFors(I + 1)))
                         If KMtch = 0 Then
                             iRet = 0
@@ -414,7 +414,8 @@ Top:
                     Else
                         ' After the first element, each literal must follow directly at the
                         ' current position. On a mismatch the scan returns to the text left after
-                        ' the first element's match and starts over, so the first literal is
+                        ' the first element's match (one character past it when that element is '*')
+                        ' and starts over, so the first literal is
                         ' sought again further right.
                         If strNLookFors(I) = Middl(LookIn, 1, LSrch) Then
                             LookIn = Middl(LookIn, LSrch + 1, Len(LookIn) - LSrch)

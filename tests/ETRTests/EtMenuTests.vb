@@ -350,7 +350,8 @@ Public Class EtMenuTests
                                 New Object() {t.optBeginsWith, True, True, "E*a"}, New Object() {t.optBeginsWith, False, True, "?eta"},
                                 New Object() {t.optContainsString, False, True, "*e?a"}, New Object() {t.optContainsString, False, True, "s?te"},
                                 New Object() {t.optContainsString, False, False, "s?te"}, New Object() {t.optContainsWord, False, False, "site"},
-                                New Object() {t.optContainsWord, False, False, "sit"}, New Object() {t.optContainsWord, False, False, "yard"}}
+                                New Object() {t.optContainsWord, False, False, "sit"}, New Object() {t.optContainsWord, False, False, "yard"},
+                                New Object() {t.optContainsString, False, True, "???????????"}}      ' eleven pieces: names of 11 or more
                             CType(Srch(0), RadioButton).PerformClick()
                             t.chkCaseSensitive.CheckState = If(CBool(Srch(1)), CheckState.Checked, CheckState.Unchecked)
                             t.chkWildcards.CheckState = If(CBool(Srch(2)), CheckState.Checked, CheckState.Unchecked)
@@ -360,7 +361,7 @@ Public Class EtMenuTests
                         Next
                         t.btnCancel.PerformClick()
                     End Sub)
-        Assert.Equal({"2", "0", "2", "2", "4", "4", "0", "4", "0", "2"}, Found.ToArray())
+        Assert.Equal({"2", "0", "2", "2", "4", "4", "0", "4", "0", "2", "3"}, Found.ToArray())
     End Sub
 
     <Fact>
