@@ -39,9 +39,13 @@ Public Class clsETEleTabs
             If ET2.Equals(etout) Then
                 ets.Remove(KeyOut)
 
-                ' InEn is passed as the Before position so the replacement keeps its place in
-                ' order.
-                ets.Add(et, Key, InEn)
+                ' InEn is passed as the Before position (or the table is appended when it was
+                ' last) so the replacement keeps its place in order.
+                If InEn > ets.Count() Then
+                    ets.Add(et, Key)
+                Else
+                    ets.Add(et, Key, InEn)
+                End If
             End If
         Next
     End Sub
