@@ -22,8 +22,8 @@ Friend Class frmAttrbutF
 	
 	Public Sub Setup(ByRef SelAtI As clsETEleTab)
 		
-		' Reset so that a reused form does not report an earlier cancel.
-		ICancel = 0
+		' Start as canceled; only OK clears this, so any other way of closing reports a cancel.
+		ICancel = 1
 		
 		Selat = SelAtI
 		NSrch = Selat.NAvl
@@ -135,6 +135,7 @@ Friend Class frmAttrbutF
             IDescf = Nothing
             ' Reload element selection array
             NSrch = NFnd
+            ICancel = 0
             Me.Close()
         End If
     End Sub
@@ -233,8 +234,10 @@ Friend Class frmAttrbutF
 
         ' Setting the index raises lbAtrb_SelectedIndexChanged, which fills the value list. Its
         ' first selection then runs FindValues(0). IAtFld must already be a list position here.
-        lbAtrb.SelectedIndex = IAtFld - 1 ' Select first entry
-        lbAtrb.SetSelected(lbAtrb.SelectedIndex, True)
+        If NAtAvl > 0 Then
+            lbAtrb.SelectedIndex = IAtFld - 1 ' Select first entry
+            lbAtrb.SetSelected(lbAtrb.SelectedIndex, True)
+        End If
 
     End Sub
 
