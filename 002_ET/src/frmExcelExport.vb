@@ -48,6 +48,16 @@ Public Class frmExcelExport
 
         Dim Sbin As String
 
+        If clbAgg.CheckedItems.Count = 0 And chkTotalsOnly.Checked Then
+            MessageBox.Show("No Aggregate Fields are selected, but Totals Only option has been checked." & vbCrLf & _
+                "This will not result in any records.  Totals Only option will be reset.", "No Aggregate Fields Selected.", _
+                MessageBoxButtons.OK, MessageBoxIcon.Information)
+            chkTotalsOnly.Checked = False
+            ' The dialog stays open, with nothing written to Selat yet, so the user sees the reset
+            ' option before pressing OK again.
+            Exit Sub
+        End If
+
         Selat.NEESel = 0
         ' IEESel is 1-based and filled in lbSelected order, so the export follows the order in
         ' which fields were checked, not table order.
@@ -94,16 +104,8 @@ Public Class frmExcelExport
                 Selat.IAggGrp(Selat.NAggGrp) = i
             End If
         Next
-        If Selat.NAgg = 0 And chkTotalsOnly.Checked Then
-            MessageBox.Show("No Aggregate Fields are selected, but Totals Only option has been checked." & vbCrLf & _
-                "This will not result in any records.  Totals Only option will be reset.", "No Aggregate Fields Selected.", _
-                MessageBoxButtons.OK, MessageBoxIcon.Information)
-            chkTotalsOnly.Checked = False
-            ' The dialog stays open so the user sees the reset option before pressing OK again.
-            Exit Sub
-        End If
-
         Selat.bTotalsOnly = chkTotalsOnly.Checked
+        Selat.bEEJustNum = chkJustNum.Checked
         Selat.NEEDecPlc = Convert.ToInt32(nudDecPlc.Value)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Close()
@@ -225,7 +227,7 @@ Public Class frmExcelExport
                 Next
 
                 bShow = False
-                For j = 1 To lbSelected.Items.Count
+                For j = 1 To Selat.NAgg
                     If Selat.IAgg(j) = i Then
                         bChk = True
                     End If
