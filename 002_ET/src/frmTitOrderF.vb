@@ -172,6 +172,9 @@ Friend Class frmTitOrderF
             If Selat.ILVAvail <> ILVAvail Then
                 IChanged = 1
             End If
+            If Selat.IHierOn <> IHierVal Then
+                IChanged = 1
+            End If
 
             If IChanged <> 0 Then
                 ' The user is only asked to keep selections when some exist; answering No clears
