@@ -96,6 +96,7 @@ Public Class frmCreateEletabFromSql
 
         If Not OpenTable(Sql, etCreater.DataTbl, etCreater.ds.Dbo.Cnn) Then
             lblSqlResult.Text = "Result: Problem with the Sql Statement."
+            btnOK.Enabled = False
             Exit Sub
         Else
             lblSqlResult.Text = "Result: Datatable returned with " & etCreater.DataTbl.Rows.Count.ToString & " rows."
@@ -140,7 +141,7 @@ Public Class frmCreateEletabFromSql
             For Each GlbSubs.Col In etCreater.DataTbl.Columns
                 fndAtr = False
                 For j As Integer = 1 To et.NAtFlds
-                    If GlbSubs.Col.ColumnName = et.AtFldTit(j) Then
+                    If GlbSubs.Col.ColumnName = RB(et.AtFldTit(j)) Then
                         fndAtr = True
                         Exit For
                     End If
@@ -349,7 +350,7 @@ Public Class frmCreateEletabFromSql
         chkDateTrunc.Checked = et.bDateTrunc
 
         N = et.NAtFlds
-        If fnd = 0 Then N = N + 2
+        If fnd = 0 Then N = N + 1 + et.NTitFlds
 
         For i As Integer = 1 To N
             If et.IdxFld = cmbIndexField.Items(i - 1) Then cmbIndexField.SelectedIndex = i - 1
