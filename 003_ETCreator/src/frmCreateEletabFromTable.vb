@@ -88,7 +88,7 @@ Public Class frmCreateEletabFromTable
             If etCreater.ds.dsInfo.IDatabaseType = 3 Then
                 etCreater.RSSql = "Select * From [" & etCreater.ds.WorkSheetName & "$]"        'Load All fields, query supplied
             Else
-                etCreater.RSSql = "Select * From " & cmbTable.Text        'Load All fields, query supplied
+                etCreater.RSSql = "Select * From " & AB(cmbTable.Text)        'Load All fields, query supplied
             End If
         End If
 
@@ -134,12 +134,12 @@ Public Class frmCreateEletabFromTable
 
         bLoaded = True
 
-        ' This raises ArgumentOutOfRangeException when TblofTbls has no rows. It also fires
+        ' Skipped, as is Combo1Change below, when TblofTbls has no rows. Setting the index fires
         ' SelectedIndexChanged, which now passes the bLoaded guard.
-        cmbTable.SelectedIndex = 0
+        If cmbTable.Items.Count > 0 Then cmbTable.SelectedIndex = 0
         btnAddTables.Enabled = False
 
-        Combo1Change()
+        If cmbTable.Items.Count > 0 Then Combo1Change()
 
 
     End Sub
@@ -281,9 +281,9 @@ Public Class frmCreateEletabFromTable
 
         Next I
 
-        ' Sized by the available count, since after this loop every available column is in the
+        ' Sized by the selected count, since after this loop every available column is in the
         ' selected list.
-        etCreater.NAtFlds = Me.lbAvlAtr.Items.Count
+        etCreater.NAtFlds = Me.lbSelAtr.Items.Count
 
         AllocateFields()
 
