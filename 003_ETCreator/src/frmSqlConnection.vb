@@ -90,7 +90,7 @@ Public Class frmSqlConnection
                 cmbSSDatabase.Items.Add(strDBName)
                 ' dsDBI.strDatabase still holds the combo text from before the list was cleared,
                 ' so that name stays selected, matched ignoring case.
-                If strDBName.ToLower = dsDBI.strDatabase.ToLower Then cmbSSDatabase.SelectedText = strDBName
+                If strDBName.ToLower = dsDBI.strDatabase.ToLower Then cmbSSDatabase.SelectedIndex = cmbSSDatabase.Items.Count - 1
             Next
             ' Picks the first database when no name matched.
             If cmbSSDatabase.Items.Count > 0 And cmbSSDatabase.SelectedIndex = -1 Then cmbSSDatabase.SelectedIndex = 0
