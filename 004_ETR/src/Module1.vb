@@ -30,9 +30,10 @@ Module Module1
     Public Helpfile As String
 
     Sub GetWorkBookName(ByRef ExcelFile As String)
+        Dim OExcel As Excel.Application = Nothing
         Try
 
-            Dim OExcel As Excel.Application = New Excel.ApplicationClass
+            OExcel = New Excel.ApplicationClass
             OExcel.Workbooks.Open(ExcelFile)
             Dim OBook As Excel.Workbook = OExcel.Workbooks(1)
             Dim OSheet As Excel.Worksheet = OBook.Worksheets(1)
@@ -44,6 +45,14 @@ Module Module1
             OExcel = Nothing
             GC.Collect()
         Catch ex As Exception
+            If OExcel IsNot Nothing Then
+                Try
+                    OExcel.Quit()
+                Catch
+                End Try
+                OExcel = Nothing
+                GC.Collect()
+            End If
             MessageBox.Show("Unable to find Excel WorkSheet Name." & vbCrLf & ex.Message, "WorkSheet Name.", MessageBoxButtons.OK)
         End Try
 
@@ -206,6 +215,7 @@ Public Class clsPref
             Return False
         End If
         Valu = ""
+        Keyword = ""
 
         If ICurKeyWord > 0 Then
             ICurKeyWord = 0
@@ -214,9 +224,9 @@ Public Class clsPref
         ' A blank line returns True, so it doesn't end the read loop.
         If Len(SRLine) = 0 Then Return True
 
-        ' The keyword runs up to and including the last "=", and the value is the rest. For
+        ' The keyword runs up to and including the first "=", and the value is the rest. For
         ' example, "/DB_Directory=C:\Data" gives Keyword "/DB_Directory=" and Valu "C:\Data".
-        Dim position As Integer = SRLine.LastIndexOf("=")
+        Dim position As Integer = SRLine.IndexOf("=")
 
         If SRLine.StartsWith("/") And position > 0 Then
             Keyword = SRLine.Substring(0, position + 1)
