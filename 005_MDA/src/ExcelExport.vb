@@ -36,6 +36,14 @@ Public Class ExcelExport
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim tmpStr As String
 
+        ' Exit Sub keeps the dialog open before any choices are written to Selat.
+        If clbAgg.CheckedItems.Count = 0 And chkTotalsOnly.Checked Then
+            MessageBox.Show("No Aggregate Columns are selected, but Totals Only option has been checked." & vbCrLf & _
+            "This will not result in any records.  Totals Only option will be reset.", "No Aggregate Columns Selected.", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            chkTotalsOnly.Checked = False
+            Exit Sub
+        End If
+
         Selat.NEESel = 0 'Save the selected columns into array
         ' lbSelected keeps the order in which columns were checked, so IEESel follows that order
         ' rather than table order.
@@ -84,16 +92,8 @@ Public Class ExcelExport
             End If
         Next
 
-        ' Exit Sub keeps the dialog open, but the column, aggregate and grouping choices are
-        ' already written to Selat by now.
-        If Selat.NAgg = 0 And chkTotalsOnly.Checked Then
-            MessageBox.Show("No Aggregate Columns are selected, but Totals Only option has been checked." & vbCrLf & _
-            "This will not result in any records.  Totals Only option will be reset.", "No Aggregate Columns Selected.", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            chkTotalsOnly.Checked = False
-            Exit Sub
-        Else
-            Selat.bTotalsOnly = chkTotalsOnly.Checked
-        End If
+        Selat.bTotalsOnly = chkTotalsOnly.Checked
+        Selat.bEEJustNum = chkJustNum.Checked
 
         Selat.NEEDecPlc = nudDecPlc.Value
 
@@ -203,10 +203,10 @@ Public Class ExcelExport
         'Add all of the available columns to the CLBAgg if JustNumeric is false, else just add the numeric items.
         clbAgg.Items.Clear()
         Dim i, j As Integer
-        ' Rebuilds from every available column, checked or not. Check states come from Selat.IAgg
+        ' Rebuilds from the checked columns only. Check states come from Selat.IAgg
         ' as last saved, not from the list's previous checks.
         For i = 1 To clbColumns.Items.Count
-            If Not chkJustNum.Checked Or clsSelMenuMod1.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or clsSelMenuMod1.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3 Then
+            If clbColumns.GetItemChecked(i - 1) And (Not chkJustNum.Checked Or clsSelMenuMod1.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 1 Or clsSelMenuMod1.ISetFldTyp(Selat.DT.Columns(i - 1).DataType.Name) = 3) Then
                 clsSelMenuMod1.bOK = False
                 For j = 1 To Selat.NAgg
                     If Selat.IAgg(j) = i Then clsSelMenuMod1.bOK = True
