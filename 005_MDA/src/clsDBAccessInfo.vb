@@ -24,7 +24,7 @@ Public Class clsDBAccessInfo
         bWriteUsernamePassword = bWUP
     End Sub
 
-    Public Sub GetSS(strServerI As String, strDatabaseI As String, strUsernameI As String, strPasswordI As String, IAuthTypeI As Integer, bWUP As Boolean) 'Sql Server
+    Public Sub GetSS(ByRef strServerI As String, ByRef strDatabaseI As String, ByRef strUsernameI As String, ByRef strPasswordI As String, ByRef IAuthTypeI As Integer, ByRef bWUP As Boolean) 'Sql Server
         strServerI = strServer
         strDatabaseI = strDatabase
         strUsernameI = strUsername
