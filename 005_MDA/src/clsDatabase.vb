@@ -54,6 +54,7 @@ Public Class clsDatabase
                     "Server=" & DBI.strServer & ";uid=" & DBI.strUsername & ";pwd=" & DBI.strPassword & ";database=" & DBI.strDatabase
                 End If
             End If
+            If Cnn IsNot Nothing Then Cnn.Close() : Cnn.Dispose()
             Cnn = New OleDbConnection(cnstr)
             Cnn.Open()
             Return True
@@ -82,7 +83,9 @@ Public Class clsDatabase
             Cnn.Open()
             Dim strSql As String = "select * from sys.databases where name = '" & Replace(DBI.strDatabase, "'", "''") & "' "
             Dr = GenGetReader(strSql)
-            Return Dr.HasRows
+            bExists = Dr.HasRows
+            Dr.Close()
+            Return bExists
         Catch
             Return False
         Finally
@@ -121,6 +124,7 @@ Public Class clsDatabase
                 [cStr] = "Server=" & DBI.strServer & ";uid=" & DBI.strUsername & ";pwd=" & DBI.strPassword & _
                        ";database=master;Provider=SQLOLEDB;" 'works
             End If
+            If Cnn IsNot Nothing Then Cnn.Close() : Cnn.Dispose()
             Cnn = New OleDbConnection([cStr])
             Cnn.Open()
 
@@ -318,6 +322,7 @@ Public Class clsDatabase
             If DimTit(NDim) = "MDA_Calculations" Or DimTit(NDim) = "MDA_Calculations_Agg" Then
                 MsgBox(DimTit(NDim) & " is a reserved word and cannot be used as a Dimension title." & vbCrLf & _
                        DimTit(NDim) & " Dimension Title Found.", MsgBoxStyle.Information, "Problem with Database.")
+                Dr.Close()
                 Return False
             End If
 
