@@ -430,8 +430,8 @@ Public Class clsMDAEleTab
     End Function
     ''' <summary>
     ''' Rebuilds every calculation for this dimension. Calculation rows leave DT and both database
-    ''' tables, then each item in Calcs is inserted again with a new ID. When bAdd is set,
-    ''' selections are saved by ID first, because view positions shift.
+    ''' tables, then each item in Calcs is inserted again with a new ID. Selections are saved by
+    ''' ID first, because view positions shift.
     ''' </summary>
     Public Sub PutCalcs(ByVal bAdd As Boolean)
         'Add or modify calculations
@@ -443,7 +443,7 @@ Public Class clsMDAEleTab
         Dim IDs(Nse) As Integer, NSeOld As Integer
         Dim CalcRec As Integer
 
-        If bAdd Then SetSelections(IDs, NSeOld)
+        SetSelections(IDs, NSeOld)
 
         'First delete calculations from DT which will have been loaded
         For I = DT.Rows.Count To 1 Step -1
@@ -498,13 +498,13 @@ Public Class clsMDAEleTab
         SetAtrValues(NElmt)
 
         DV.Sort = Source
-        If bAdd Then GetSelections(IDs, NSeOld)
+        GetSelections(IDs, NSeOld)
         ' Forces Sort even though Source is unchanged, since DT now holds new rows.
         ISorted = 0
         ReSort()
-        ' Recomputes the IDs assigned above, starting from NElmtNonCalc. This matches only when
-        ' NElmtNonCalc equals the row count left after the calculation rows were removed.
-        Recs = NElmtNonCalc
+        ' Recomputes the IDs assigned above, starting from the row count left after the
+        ' calculation rows were removed.
+        Recs = NElmt - Calcs.Count
         For Each Calc In Calcs
             Recs += 1
             CalcRec = FindCalcIDPos(Recs)
@@ -656,9 +656,12 @@ Public Class clsMDAEleTab
 
         If NTitFlds = 1 Then
             ' Uses ID - 1 as the DT row index, so IDs must follow DataTable order starting at 1.
-            ' Sort rebuilds the view but leaves stored selection positions as they were.
+            ' Sort rebuilds the view, so selections are saved by ID and mapped back afterward.
+            Dim SelID(Nse), IO As Integer
+            SetSelections(SelID, IO)
             DT.Rows(ID(IPos) - 1).Item(TitFlds(1)) = strTitle
             Sort()
+            GetSelections(SelID, IO)
             TitleChange = True
         Else
             TitleChange = False
@@ -909,9 +912,9 @@ ReadEnd:
 
     ''' <summary>
     ''' DataView.Find needs exactly one key per sort column. objSrchVal has NAtrSrt entries, which
-    ''' matches Source only when the title part contributes a single column. Levels below NSrc are
-    ''' passed as Nothing. When no row matches, Find gives -1 and the result falls back to ICurRw +
-    ''' 1.
+    ''' matches Source only when the title part contributes a single column. When NSrc is below
+    ''' NAtrSrt the view is scanned for the first row matching levels 1..NSrc instead. When no row
+    ''' matches, the result falls back to ICurRw + 1.
     ''' </summary>
     Public Function MyFindFirst(ByRef NSrc As Integer, ByVal IParents_Inx() As Integer, ByRef ICurRw As Integer) As Integer
 
@@ -933,7 +936,24 @@ ReadEnd:
         Next
 
         'Now use find to locate position in current dataview
-        IPos = DV.Find(objSrchVal) + 1
+        If NSrc < NAtrSrt Then
+            IPos = 0
+            For IRow As Integer = 1 To DV.Count
+                Dim bMatch As Boolean = True
+                For CurAtr = 1 To NSrc
+                    If GetAtVal(IRow, IAtrSrtP(CurAtr)) <> AtVal(IParents_Inx(CurAtr), IAtrSrtP(CurAtr)) Then
+                        bMatch = False
+                        Exit For
+                    End If
+                Next
+                If bMatch Then
+                    IPos = IRow
+                    Exit For
+                End If
+            Next
+        Else
+            IPos = DV.Find(objSrchVal) + 1
+        End If
         If IPos = 0 Then IPos = ICurRw + 1
         MyFindFirst = IPos
 
@@ -974,9 +994,11 @@ ReadEnd:
         End If
 
         Nse = NseCan
+        ReDim IseFA(NElmt)
         For I = 1 To NseCan
             If I <= NElmt And IseCan(I) <= NElmt Then
                 Ise(I) = IseCan(I)
+                IseF(IseCan(I)) = True
             End If
         Next
     End Sub
@@ -1639,16 +1661,16 @@ LeavesDone:
     End Sub
 
     Private Function ObjVal(ByRef V As String, ByRef IFldTyp As Integer) As Object
-        ' Turns a display string back into the column's type for DataView.Find: type 0 stays text,
-        ' 2 becomes a date, 3 an Int32, and others a Double.
+        ' Turns a display string back into the column's type for DataView.Find: types 0 and 1 stay
+        ' text, 2 becomes a date, 3 an Int32, and others a Double.
         Select Case IFldTyp
-            Case 0
+            Case 0, 1
 
                 ObjVal = V
             Case 2
                 ObjVal = Convert.ToDateTime(V)
             Case 3
-                ObjVal = Convert.ToInt32(V)
+                ObjVal = Integer.Parse(V, System.Globalization.NumberStyles.Number Or System.Globalization.NumberStyles.AllowParentheses)
             Case Else
                 ObjVal = Convert.ToDouble(V)
         End Select
