@@ -410,7 +410,7 @@ Public Class clsMDAtoNewMDABuilder
                         mycmd.CommandText = sqlString
                         mycmd.ExecuteNonQuery()
                         If Cancelled Then Exit For
-                        Cancelled = UpdateStatusForm(J, NElmt(I))
+                        Cancelled = UpdateStatusForm(J, SourceMDA.Nse(I))
                         If Cancelled Then Exit For
                     Next
                     If Cancelled Then Exit For
@@ -458,7 +458,7 @@ Public Class clsMDAtoNewMDABuilder
                             Next I
 
                             ' NA is always written as 0 on this path.
-                            sqlString = sqlString & MeasVal.ToString & ", 0)"
+                            sqlString = sqlString & MeasVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", 0)"
 
                             mycmd.CommandText = sqlString
                             mycmd.ExecuteNonQuery()
@@ -466,6 +466,7 @@ Public Class clsMDAtoNewMDABuilder
                         Catch ex As Exception
                             MessageBox.Show("Build error encountered.", "Build error encountered.")
                             Cancelled = True
+                            Exit Do
                         End Try
                     End If
 
@@ -596,7 +597,7 @@ Public Class clsMDAtoNewMDABuilder
                                 sqlString = sqlString & IElp(I).ToString & ", "
                             Next I
 
-                            sqlString = sqlString & MeasVal.ToString & ", 0)"
+                            sqlString = sqlString & MeasVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", 0)"
 
                             mycmd.CommandText = sqlString
                             mycmd.ExecuteNonQuery()
@@ -604,6 +605,7 @@ Public Class clsMDAtoNewMDABuilder
                         Catch ex As Exception
                             MessageBox.Show("Build error encountered.", "Build error encountered.")
                             Cancelled = True
+                            Exit Do
                         End Try
                     End If
 
@@ -821,6 +823,7 @@ Public Class clsMDAtoNewMDABuilder
 
             ' myConn is replaced here by a connection to the new database; the fill step uses this
             ' one and closes it.
+            If myConn IsNot Nothing Then myConn.Dispose()
             myConn = New SqlConnection(myString)
             myConn.Open()
 
@@ -1011,6 +1014,7 @@ Public Class clsMDAtoNewMDABuilder
                     Catch ex As Exception
                         MessageBox.Show("Build error encountered.", "Build error encountered.")
                         Cancelled = True
+                        Exit Do
                     End Try
 
                 End If
@@ -1019,7 +1023,7 @@ Public Class clsMDAtoNewMDABuilder
             Loop
             RST.Close()
         End If
-        Cancelled = UpdateStatusForm(IAccRec, NOutRecs)
+        Cancelled = UpdateStatusForm(IAccRec, NOutRecs) Or Cancelled
         MYConn.Close()
 
         FillMDAAccessTables = Cancelled
@@ -1137,6 +1141,7 @@ Public Class clsMDAtoNewMDABuilder
                     Catch ex As Exception
                         MessageBox.Show("Build error encountered.", "Build error encountered.")
                         Cancelled = True
+                        Exit Do
                     End Try
 
                 End If
@@ -1145,7 +1150,7 @@ Public Class clsMDAtoNewMDABuilder
             Loop
             RST.Close()
         End If
-        Cancelled = UpdateStatusForm(IAccRec, NOutRecs)
+        Cancelled = UpdateStatusForm(IAccRec, NOutRecs) Or Cancelled
         MYConn.Close()
 
         FillMDAAccessTablesPlus = Cancelled
