@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports System.Globalization
 
 Public Class clsNumbersTable
     Public DB As clsDatabase
@@ -42,7 +43,7 @@ Public Class clsNumbersTable
         For I As Integer = 1 To NDim
             sql = sql & IEP(I).ToString & ","
         Next
-        sql = sql & dblValue.ToString
+        sql = sql & dblValue.ToString(CultureInfo.InvariantCulture)
 
         sql = sql & ",0"
 
@@ -50,7 +51,7 @@ Public Class clsNumbersTable
         DB.GenNonQuerySql("Insert into Numbers Values (" & sql & ") ")
     End Sub
     Public Sub Update(ByVal ID As Integer, ByVal dblValue As Double)
-        DB.GenNonQuerySql("Update Numbers Set Numbers=" & dblValue.ToString & " where Numbers_ID=" & ID.ToString)
+        DB.GenNonQuerySql("Update Numbers Set Numbers=" & dblValue.ToString(CultureInfo.InvariantCulture) & " where Numbers_ID=" & ID.ToString)
     End Sub
     '-------------------------------------------------------------------------------------------
     '  Delete
