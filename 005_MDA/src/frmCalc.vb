@@ -18,9 +18,9 @@ Public Class frmCalc
 
 
         If TabControl1.Controls.Count > 0 Then
-            For Each Tab In TabControl1.Controls
-                TabControl1.Controls.Remove(Tab)
-            Next
+            Do While TabControl1.Controls.Count > 0
+                TabControl1.Controls.RemoveAt(0)
+            Loop
         End If
 
         NDim = 0
@@ -190,8 +190,8 @@ Public Class frmCalc
                 For IDel = 1 To Selat.Nse
                     If Selat.Ise(IDel) > ICalcID Then
                         et = Selat
-                        et.Ise(IDel) = Selat.Ise(IDel) - 1
                         Selat.IseF(Selat.Ise(IDel)) = False
+                        et.Ise(IDel) = Selat.Ise(IDel) - 1
                     End If
                 Next
                 ' This second pass runs after all IDs have shifted, so it re-marks the flags for
