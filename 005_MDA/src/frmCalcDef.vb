@@ -935,7 +935,7 @@ Public Class frmCalcDef
                     ' A new calculation starts on the dimension given by Selats.ITimeDim.
                     IDimSel = Selats.ITimeDim - 1
                 Else
-                    IDimSel = ValIntRange(Calc.Value2, 1, cmbPDPPMeasure.Items.Count) - 1
+                    IDimSel = ValIntRange(Calc.Value2, 1, cmbPDPPDim.Items.Count) - 1
                 End If
                 cmbPDPPDim.SelectedIndex = IDimSel
                 nudPDPPNumPeriodsPrevious.Value = ValIntRange(Calc.Value3, 1, CInt(nudPDPPNumPeriodsPrevious.Maximum))
