@@ -24,6 +24,7 @@ Public Class frmCreateTableFromSql
     Sql = LTrim(txtSql.Text)
     If Not OpenTable(Sql, MDABuilder.DataTbl, MDABuilder.ds.cnn) Then
       lblSqlResult.Text = "Result: Problem with the Sql Statement."
+      btnOK.Enabled = False
       Exit Sub
     End If
     lblSqlResult.Text = "Result: Datatable returned with " & MDABuilder.DataTbl.Rows.Count.ToString & " rows."
