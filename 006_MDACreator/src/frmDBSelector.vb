@@ -60,7 +60,11 @@ Public Class frmDBSelector
         ElseIf rbMySql.Checked Then
             ds.IDBTyp = eDBType.MySql
             Dim frm2 As New frmSqlConnection
-            ds.OpenDataSource(ds.IDBTyp, GlbSubs.gDSN)
+            If frm2.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                ds.OpenDataSource(ds.IDBTyp, GlbSubs.gDSN)
+            Else
+                GlbSubs.gDSN = ""
+            End If
 
         ElseIf rbExcelFile.Checked Then
             ds.IDBTyp = eDBType.Excel
