@@ -38,10 +38,8 @@ Public Class frmMDABuilder
             ' Builder arrays are 1-based and index 0 is unused, while DataTable columns are
             ' 0-based, so field i is column i - 1.
             MDABuilder.AtFldTit(i) = MDABuilder.DataTbl.Columns(i - 1).ColumnName
-            ' The title goes through RemoveBraket before the column is looked up by name to read
-            ' its data type.
-            s = RemoveBraket(MDABuilder.AtFldTit(i))
-            s = MDABuilder.DataTbl.Columns(s).DataType.Name
+            ' The column is read by position to get its data type.
+            s = MDABuilder.DataTbl.Columns(i - 1).DataType.Name
             MDABuilder.AtFldTyp(i) = clsMDABuilder.ISetFldTyp(s)
         Next i
         'Only show available attributes if they exist and if they already exist:
