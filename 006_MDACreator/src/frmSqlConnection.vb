@@ -34,6 +34,9 @@ Public Class frmSqlConnection
         txtCatalog.Text = gCat
         txtUsername.Text = gUsn
         txtPassword.Text = gPwd
+        If gSqlServerAuthType = "Sql Server" Then
+            rbSqlServerAuth.Checked = True
+        End If
 
     End Sub
 
