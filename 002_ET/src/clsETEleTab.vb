@@ -2859,6 +2859,13 @@ Resort1:
 
             Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As System.Exception
+            Try
+                If ExcelApp IsNot Nothing AndAlso Not ExcelApp.Visible Then
+                    ExcelApp.DisplayAlerts = False
+                    ExcelApp.Quit()
+                End If
+            Catch
+            End Try
             MsgBox("** An error occurred loading Excel **." & vbCrLf & "Error Description: " & ex.Message)
         Finally
 

@@ -17,6 +17,9 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Number of sheets a workbook made by Workbooks.Add gets.</summary>
         Public Property SheetsInNewWorkbook As Integer = 1
 
+        ''' <summary>Excel's prompts, such as the one to save on Quit; the stand-in has none to show.</summary>
+        Public Property DisplayAlerts As Boolean = True
+
         Public ReadOnly Property Workbooks As Workbooks
             Get
                 Return mWorkbooks
