@@ -642,6 +642,7 @@ Partial Public Class clsMDABuilder
                             Catch ex As Exception
                                 MessageBox.Show("Build error encountered.", "Build error encountered.")
                                 FillMDAAccessTables = True
+                                Exit Do
                             End Try
                         End If
                     Next J
@@ -744,7 +745,7 @@ Partial Public Class clsMDABuilder
                             For I = 1 To NDim
                                 strCmd = strCmd & IElp(I).ToString & ", "
                             Next I
-                            strCmd = strCmd & MeasVal(J).ToString & ", "
+                            strCmd = strCmd & MeasVal(J).ToString(System.Globalization.CultureInfo.InvariantCulture) & ", "
                             ' VB converts True to -1, so Abs makes NA 1 for an NA or ND cell and 0
                             ' otherwise.
                             strCmd = strCmd & Math.Abs(CInt(MeasNAND(J))).ToString & ") "
@@ -755,6 +756,7 @@ Partial Public Class clsMDABuilder
                                 MessageBox.Show("Build error encountered." & vbCrLf & _
                                                 ex.Message, "Build error encountered.")
                                 FillMDASSTables = True
+                                Exit Do
                             End Try
                         End If
                     Next J
