@@ -153,13 +153,13 @@ Public Class clsPrintGrid
         Dim iLeft As Single   ' Left Side of the drawing area
         Dim STmp As String
         Dim DRow As DataRow
-        Dim iCellWidth, iWidth, iRight, cCellWidth, Cpos As Single
+        Dim iCellWidth, iWidth, iTop, cCellWidth, Cpos As Single
         Dim iPos As Single = 0  ' Current vertical position in the drawing area
         ' Figure out boundries of the page to draw on
         ILin = 0
         iLeft = ev.MarginBounds.Left       ' Left Boundry
         ' Holds the top margin; every line's vertical position is measured from it.
-        iRight = ev.MarginBounds.Top       ' Top Boundry
+        iTop = ev.MarginBounds.Top       ' Top Boundry
         STmp = ""
         mGrf = ev.Graphics                 ' Grab the drawing surface
         mBrsh = New SolidBrush(Color.Black) ' Set the drawing color
@@ -171,7 +171,7 @@ Public Class clsPrintGrid
         mFont = New Font("Courier New", C, FontStyle.Regular)
         IPage = IPage + 1
         '********************PRINT******HEADER****************************
-        iPos = iRight
+        iPos = iTop
         linesPerPage = (ev.MarginBounds.Height - mFont.GetHeight(ev.Graphics)) \ mFont.GetHeight(ev.Graphics)
         IStopRow = IStartRow + linesPerPage - 1
         ' An empty table gives IStopRow = -1, so no rows are drawn and paging ends.
@@ -180,10 +180,10 @@ Public Class clsPrintGrid
         End If
         'Draw the heading centered on the page and the page number on the right.
         Cpos = iLeft + (ev.MarginBounds.Width - ev.Graphics.MeasureString(Heading, buFont).Width) \ 2
-        ev.Graphics.DrawString(Heading, buFont, Brushes.Black, Cpos, iRight)
+        ev.Graphics.DrawString(Heading, buFont, Brushes.Black, Cpos, iTop)
         tmp = "Page " & IPage.ToString
         Cpos = iLeft + (ev.MarginBounds.Width - ev.Graphics.MeasureString(tmp, bFont).Width)
-        ev.Graphics.DrawString(tmp, bFont, Brushes.Black, Cpos, iRight)
+        ev.Graphics.DrawString(tmp, bFont, Brushes.Black, Cpos, iTop)
 
         '*********Headers*******************
         ILin = 2
@@ -220,7 +220,7 @@ Public Class clsPrintGrid
         stringFormat.SetTabStops(0.0F, tabs)
         '*************************************************************
         Cpos = iLeft
-        iPos = iRight + (ILin * mFont.GetHeight(ev.Graphics))
+        iPos = iTop + (ILin * mFont.GetHeight(ev.Graphics))
         For Icol = 0 To IStopCol
             If Icol = 0 Or Icol >= IStartCol Then
                 ' Offset by the spare width so the text is right-aligned within its column.
@@ -231,7 +231,7 @@ Public Class clsPrintGrid
         Next
         ILin = ILin + 2
         For iRow = IStartRow To IStopRow
-            iPos = iRight + (ILin * mFont.GetHeight(ev.Graphics))
+            iPos = iTop + (ILin * mFont.GetHeight(ev.Graphics))
             aFont = mFont
             Cpos = iLeft
             For Icol = 0 To IStopCol

@@ -402,7 +402,7 @@ Public Class frmMDABuilder
         End If
     End Sub
 
-    Private Sub txtSSDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSSDatabase.TextChanged
+    Private Sub cmbSSDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSSDatabase.TextChanged
         If cmbSSDatabase.Text.Length > 0 And txtSServer.Text.Length > 0 Then btnOK.Enabled = True
     End Sub
 
