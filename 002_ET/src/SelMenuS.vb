@@ -1030,7 +1030,7 @@ Friend Class SelMenuS
                 ' The first row's height stands for every row, so lvSel must hold at least one
                 ' item here.
                 INewPos = e.Y \ lvSel.Items(0).GetBounds(ItemBoundsPortion.Entire).Height
-                If INewPos > lvSel.Items.Count Then INewPos = CInt(lvSel.Items.Count) + 1
+                If INewPos > lvSel.Items.Count Then INewPos = lvSel.Items.Count + 1
                 'Save selected items
                 NewEle = 0
                 For I = 1 To lvSel.Items.Count

@@ -637,7 +637,7 @@ Public Class clsMDAEleTab
         ' Non-empty title fields are joined with ", ": Alpha, empty, Beta gives Alpha, Beta. A
         ' null field yields the text null. An out-of-range IPos returns a single space.
         For FPos = 1 To NTitFlds
-            TPart = StrV2(DV(IPos - 1), CStr(TitFlds(FPos)), 1)
+            TPart = StrV2(DV(IPos - 1), TitFlds(FPos), 1)
             If Len(TPart) > 0 Then
                 If Len(SPart) > 0 Then
                     SPart = SPart & ", " & TPart
@@ -1177,7 +1177,7 @@ L17:
             End If
         End If
 NodeDone:
-        PNd = CType(SelMenuF.PNodes(CType(ParentNode.Tag, Object)), clsPNode)
+        PNd = CType(SelMenuF.PNodes(ParentNode.Tag), clsPNode)
         PNd.IExpanded = True
 
     End Sub
@@ -1605,10 +1605,10 @@ LeavesDone:
 
     Public Function StrV2c(ByRef rw As DataRowView, ByVal fld As String, ByVal IFldTyp As Integer) As String
 
-        If IsDBNull(rw(CStr(fld))) Then
+        If IsDBNull(rw(fld)) Then
             StrV2c = "null"
         Else
-            StrV2c = rw(CStr(fld)).ToString
+            StrV2c = rw(fld).ToString
         End If
     End Function
 
@@ -1619,28 +1619,28 @@ LeavesDone:
 
         'With bDateTrunc set, dates are returned in yyyy/MM/dd format.
 
-        If IsDBNull(rw(CStr(fld))) Then
+        If IsDBNull(rw(fld)) Then
             ' A null and the text "null" give the same string, so they compare equal wherever
             ' values are compared as strings.
             StrV2 = "null"
         Else
             Select Case IFldTyp
                 Case 0, 1
-                    StrV2 = rw(CStr(fld)).ToString
+                    StrV2 = rw(fld).ToString
                 Case 2
                     ' yyyy/MM/dd sorts as text in date order and is the layout FixSQLConst2 parses
                     ' back.
                     If bDateTrunc Then
-                        StrV2 = Format(rw(CStr(fld)), "yyyy/MM/dd")
+                        StrV2 = Format(rw(fld), "yyyy/MM/dd")
                     Else
-                        StrV2 = rw(CStr(fld)).ToString
+                        StrV2 = rw(fld).ToString
                     End If
                 Case 3
                     ' Rounds to a whole number and adds the culture's group separators, e.g.
                     ' 12,346 for 12345.6 under en-US.
-                    StrV2 = FormatNumber(rw(CStr(fld)), 0)
+                    StrV2 = FormatNumber(rw(fld), 0)
                 Case Else
-                    StrV2 = rw(CStr(fld)).ToString
+                    StrV2 = rw(fld).ToString
             End Select
         End If
 
