@@ -325,7 +325,7 @@ Friend Class TitSrch
             Me.Text = "Search By Name"
         End If
     	'
-    	chkWildcards.CheckState = 1
+    	chkWildcards.CheckState = System.Windows.Forms.CheckState.Checked
     	'
 	End Sub
 	
@@ -336,7 +336,7 @@ Friend Class TitSrch
     		' make certain wild cards appear
             If eventSender.Checked Then
                 If eventSender Is optContainsWord Then
-                    Me.chkWildcards.CheckState = 0
+                    Me.chkWildcards.CheckState = System.Windows.Forms.CheckState.Unchecked
                     Me.chkWildcards.Visible = False
                 Else
                     Me.chkWildcards.Visible = True

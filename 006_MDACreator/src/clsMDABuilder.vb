@@ -1008,7 +1008,7 @@ Partial Public Class clsMDABuilder
         ' Type 0 text maps Y to 1 and N to 0. NA and ND become the markers -128 and -256, with
         ' bNAND set. Any text that still will not convert becomes 0.
         Select Case AtFldTyp(IFld)
-            Case 0          'String
+            Case eFldType.String
                 If Tit = "Y" Then
                     Tit = "1"
                 ElseIf Tit = "N" Then
@@ -1020,8 +1020,8 @@ Partial Public Class clsMDABuilder
                     Tit = "-256"
                     bNAND = True
                 End If
-            ' Fields of type 2 always contribute 0.
-            Case 2
+            ' Date fields always contribute 0.
+            Case eFldType.DateTime
                 Tit = "0"
         End Select
         Try

@@ -84,14 +84,14 @@ Public Class frmMDABuilder
         txtSServer.Text = MDABuilder.Pref.DefSqlServerServer
         cmbSSDatabase.Text = MDABuilder.Pref.DefMDADB
         ' Any nonzero type selects the SQL Server tab.
-        If MDABuilder.MDAOutDatabaseType = 0 Then
+        If MDABuilder.MDAOutDatabaseType = clsMDABuilder.EOutDatabaseTypes.eAccess Then
             tabDatabase.SelectedIndex = 0
         Else
             tabDatabase.SelectedIndex = 1
         End If
         ' Only 1 selects Windows sign-in. This runs after MDABuilder is assigned, so the
         ' CheckedChanged handlers also write the type back.
-        If MDABuilder.MDASSAuthenticationType = 1 Then
+        If MDABuilder.MDASSAuthenticationType = clsMDABuilder.ESSAuthenticationType.eWindowsAuthentication Then
             rbWindowsAuth.Checked = True
         Else
             rbSqlServerAuth.Checked = True
@@ -186,8 +186,8 @@ Public Class frmMDABuilder
             Call AddExt(MDABuilder.MDADb, ".mdb", 1)
             If Exist(MDABuilder.MDADb) Then
                 InewDB = MsgBox(MDABuilder.MDADb & " already exists." & vbCrLf & vbCrLf & "Overwrite it?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Overwrite the Access Database file?")
-                ' 7 is No and 2 is Cancel. Only Yes goes on to delete the existing file.
-                If InewDB = 7 Or InewDB = 2 Then
+                ' Only Yes goes on to delete the existing file.
+                If InewDB = MsgBoxResult.No Or InewDB = MsgBoxResult.Cancel Then
                     Exit Function
                 Else
                     Try
