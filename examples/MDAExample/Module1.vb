@@ -1,5 +1,5 @@
 ''' <summary>
-''' The part of the MDA viewer (MDAccess2, not in this code) that jobs 17-24 need: opens an MDA database
+''' The part of the MDA viewer (MDAccess2, not in this code) that calls the MDA library: opens an MDA database
 ''' (Access file or SQL Server) with clsMDA.DbOpen and runs the library's selection menu, calculations,
 ''' exports, print preview and copies, GSubs.GetSelm, and clsMDABuilder.ShowCreateTableForms.
 ''' Start: mono MDAExample.exe [MDA database .mdb]
@@ -104,14 +104,14 @@ Public Class frmMDAExample
         If DBI IsNot Nothing Then OpenMDA(DBI)
     End Sub
 
-    ' Job 17: the data table from a source of the builder's own choosing, then the build (job 16's forms).
+    ' The data table from a source of the builder's own choosing, then the build (MDA Out's forms).
     Private Sub BuildFromSource()
         Dim Bldr As New MDA_Creator.clsMDABuilder
         If Not Bldr.ShowCreateTableForms() Then Exit Sub
         If Bldr.CreateMDA(New clsDBAccessInfo) Then OpenMDA(Bldr.MDAOutDBI)
     End Sub
 
-    ' Job 24: which dimensions the grid lists, and in which order; the others stay at their first selection.
+    ' Which dimensions the grid lists, and in which order; the others stay at their first selection.
     Private Sub ChooseGridDims()
         Dim N As Integer = MDAx.NDim, NSel As Integer = NGrid, IRtn As Integer
         Dim Ele(N) As String, ISef(N) As Integer, ISe(N) As Integer
@@ -126,7 +126,7 @@ Public Class frmMDAExample
         If IRtn = 0 Then IGrid = ISe : NGrid = NSel
     End Sub
 
-    ' Jobs 18, 21, 22: one row per combination of the selected elements of the grid's dimensions.
+    ' One row per combination of the selected elements of the grid's dimensions.
     Public Sub LoadGrid()
         Dim DT As New DataTable, IP(MDAx.NDim) As Integer, IEP(MDAx.NDim) As Integer, V As Double, K As Integer
         RowIEP.Clear()
@@ -174,7 +174,7 @@ Public Class frmMDAExample
         MDAx.DbWriteByPos(RowIEP(e.RowIndex), V)
     End Sub
 
-    ' Job 23: the selection (and the new element, if one is typed, added to the chosen dimension) into a
+    ' The selection (and the new element, if one is typed, added to the chosen dimension) into a
     ' new Access or SQL Server database.
     Private Sub CopyMDA(ByVal bBuilder As Boolean)
         Dim DBI As clsDBAccessInfo

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 11-14: ET's selection menu, searches, Organize and Excel Out, on element tables that
+''' ET's selection menu, searches, Organize and Excel Out, on element tables that
 ''' clsETEleTab.TabSetup builds from an Access table read through the OleDb stand-in, as ETR's
 ''' Show and Show All present them; then the rules these rest on.
 ''' </summary>
@@ -119,7 +119,7 @@ Public Class EtMenuTests
     ' ----- Jobs
 
     <Fact>
-    Public Sub Job11_SelectRemoveSelectAll_OKKeepsTheSelection_CancelRestoresIt()
+    Public Sub SelectRemoveSelectAll_OKKeepsTheSelection_CancelRestoresIt()
         Dim et As ET.clsETEleTab = Sites()
         Dim strSel As String = ""
         Present(et, Sub(f)
@@ -151,7 +151,7 @@ Public Class EtMenuTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ShowAll_EachTableOnItsTab_CancelRestoresEveryTable()
+    Public Sub ShowAll_EachTableOnItsTab_CancelRestoresEveryTable()
         Dim et As ET.clsETEleTab = Sites()
         Dim et2 As ET.clsETEleTab = LoadET("Worker", "CREATE TABLE Crew (ID Integer, Name Text(20), Role Text(20))",
             {New Object() {1, "Ann", "Lead"}, New Object() {2, "Bob", "Crew"}, New Object() {3, "Cid", "Crew"}}, "Name", {"Role"})
@@ -184,7 +184,7 @@ Public Class EtMenuTests
     End Sub
 
     <Fact>
-    Public Sub Job12_SearchByNameThenByAttribute_ShrinksTheAvailableList()
+    Public Sub SearchByNameThenByAttribute_ShrinksTheAvailableList()
         Dim et As ET.clsETEleTab = Sites()
         Dim strByName As String = "", strByAtt As String = "", strValues As String = ""
         Dim NListed As Integer
@@ -219,7 +219,7 @@ Public Class EtMenuTests
     End Sub
 
     <Fact>
-    Public Sub Job13_Organize_SetsSortOrderDisplayedFieldsAndHierarchy()
+    Public Sub Organize_SetsSortOrderDisplayedFieldsAndHierarchy()
         Dim et As ET.clsETEleTab = Sites()
         Dim strRegions As String = "", strSouth As String = ""
         Present(et, Sub(f)
@@ -251,7 +251,7 @@ Public Class EtMenuTests
     End Sub
 
     <Fact>
-    Public Sub Job14_ExcelOut_PutsTheChosenColumnsAggregatesAndTotalsInTheSheet()
+    Public Sub ExcelOut_PutsTheChosenColumnsAggregatesAndTotalsInTheSheet()
         Dim et As ET.clsETEleTab = Sites()
         et.SetSort(2, {0, 1, 4})
         Dim strSheet As String = ""

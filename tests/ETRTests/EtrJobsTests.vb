@@ -2,9 +2,9 @@ Imports ETR
 Imports ET_Creator
 
 ''' <summary>
-''' Jobs 2-10: ETR started as Module1.Main starts it, its menus and buttons pressed, every dialog
-''' answered as a user would (through ModalDriver), on data sources made here; then the rules these
-''' jobs rest on: the .etd and preferences keywords and the data sources' open errors.
+''' ETR started as Module1.Main starts it, its menus and buttons pressed, every dialog
+''' answered as a user would (through ModalDriver), on data sources made here; then the rules they
+''' rest on: the .etd and preferences keywords and the data sources' open errors.
 ''' </summary>
 Public Class EtrJobsTests
 
@@ -213,7 +213,7 @@ Public Class EtrJobsTests
     ' ----- Jobs
 
     <Fact>
-    Public Sub Job2_Preferences_FolderCreatedOnRequest_WrittenAndReadBack()
+    Public Sub Preferences_FolderCreatedOnRequest_WrittenAndReadBack()
         Run(Sub()
                 Acts("frmDBSelector") = Sub(f) f.Close()
                 Acts("frmPreferences") = Sub(f)
@@ -235,7 +235,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job3_AccessTableFromTheSqlForm_ItsRowInTheGrid_ItsMenu()
+    Public Sub AccessTableFromTheSqlForm_ItsRowInTheGrid_ItsMenu()
         Run(Sub()
                 Dim strDb As String = MakeDb("Sales.mdb")
                 Acts("DialogForm") = Sub(d) Ctls(d).OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
@@ -258,7 +258,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job3_AccessFileNotFound_AnotherChosen_IsTheTablesSource()
+    Public Sub AccessFileNotFound_AnotherChosen_IsTheTablesSource()
         Run(Sub()
                 PickFile("rbAccess", Path.Combine(strDir, "Missing.mdb"))
                 FileNames.Enqueue(MakeDb("Sales.mdb"))
@@ -272,7 +272,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job4_TableMenu_JoinThroughFrmAtIdx_GeneratesTheSql()
+    Public Sub TableMenu_JoinThroughFrmAtIdx_GeneratesTheSql()
         Run(Sub()
                 Acts("frmCreateEletabFromSql") = Sub(f)
                                                       Dim s As frmCreateEletabFromSql = CType(f, frmCreateEletabFromSql)
@@ -305,7 +305,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ExcelWorkbook_FirstSheetFillsTheSql()
+    Public Sub ExcelWorkbook_FirstSheetFillsTheSql()
         Run(Sub()
                 PickFile("rbExcelFile", MakeXlsx())
                 SqlForm(Nothing, "Products")
@@ -317,7 +317,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job6_SqlServer_LoginListsTheDatabases_TableFromOne()
+    Public Sub SqlServer_LoginListsTheDatabases_TableFromOne()
         Dim strDb As String = "EtrJobs_" & Guid.NewGuid.ToString("N").Substring(0, 8)
         SqlRun("master", "CREATE DATABASE " & strDb)
         Try
@@ -350,7 +350,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job7_Oracle_DataSourceNameOpensItsFile()
+    Public Sub Oracle_DataSourceNameOpensItsFile()
         Run(Sub()
                 Environment.SetEnvironmentVariable("ETR_ORACLE_DIR", strDir)
                 MakeDb("ORCL.db")
@@ -370,7 +370,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job8_EditKeepsTheSqlAndReplacesTheTable_DeleteThenDeleteAll()
+    Public Sub EditKeepsTheSqlAndReplacesTheTable_DeleteThenDeleteAll()
         Run(Sub()
                 SqlForm("Customers", "Cust")
                 StartEtr(1, MakeDb("Sales.mdb"))
@@ -400,7 +400,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job9_SaveSaveAsOpen_TablesRebuiltWithTheirSettings_LastEtrOnClose()
+    Public Sub SaveSaveAsOpen_TablesRebuiltWithTheirSettings_LastEtrOnClose()
         Run(Sub()
                 SqlForm("Customers", "Cust")
                 StartEtr(1, MakeDb("Sales.mdb"))
@@ -440,7 +440,7 @@ Public Class EtrJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job10_AboutHelpWebPagesAndExit()
+    Public Sub AboutHelpWebPagesAndExit()
         Dim strAbout As String = ""
         Run(Sub()
                 Acts("frmDBSelector") = Sub(f) f.Close()

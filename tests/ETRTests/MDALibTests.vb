@@ -2,10 +2,10 @@ Imports System.Data.OleDb
 Imports MDA
 
 ''' <summary>
-''' Jobs 18-24: the MDA viewer's library as examples/MDAExample joins it (open, selection menu,
+''' The MDA viewer's library as examples/MDAExample joins it (open, selection menu,
 ''' calculations, Excel exports, print preview, copies) and GSubs.GetSelm, on an MDA database made
 ''' with MDA's clsDatabase.Create; then the rules these rest on (calculation types, aggregation keys,
-''' strides of Numbers_ID). Job 17 (ShowCreateTableForms) is in MdaOutTests.
+''' strides of Numbers_ID). ShowCreateTableForms is tested in MdaOutTests.
 ''' </summary>
 Public Class MDALibTests
 
@@ -81,7 +81,7 @@ Public Class MDALibTests
     ' ----- Jobs
 
     <Fact>
-    Public Sub Job18_Open_ReadsDimensionsAndCells_WriteIsKept()
+    Public Sub Open_ReadsDimensionsAndCells_WriteIsKept()
         Run(Sub()
                 Dim MDAx As clsMDA = OpenMDA(MakeMDA())
                 Assert.Equal("Region|Product|Measures", String.Join("|", MDAx.DimTit.Skip(1).Take(MDAx.NDim)))
@@ -99,7 +99,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job19_Present_OKKeepsTheSelection_CancelRestoresIt()
+    Public Sub Present_OKKeepsTheSelection_CancelRestoresIt()
         Dim MDAx As clsMDA = Nothing, strTab As String = "", bOK As Boolean
         Run(Sub()
                 MDAx = OpenMDA(MakeMDA())
@@ -120,7 +120,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job20_AggregationMadeInFrmCalcDef_IsStoredAndReadBack()
+    Public Sub AggregationMadeInFrmCalcDef_IsStoredAndReadBack()
         Dim MDAx As clsMDA = Nothing
         Run(Sub()
                 Dim DBI As clsDBAccessInfo = MakeMDA()
@@ -150,7 +150,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job21_ExcelExports_DimensionAndGrid_FillTheSheets()
+    Public Sub ExcelExports_DimensionAndGrid_FillTheSheets()
         Dim strSheets As String = ""
         Run(Sub()
                 Dim MDAx As clsMDA = OpenMDA(MakeMDA())
@@ -170,7 +170,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job22_PrintGrid_ShowsThePreviewOfNumbersAndText()
+    Public Sub PrintGrid_ShowsThePreviewOfNumbersAndText()
         Run(Sub()
                 Dim DT As New DataTable
                 DT.Columns.Add("Region") : DT.Columns.Add("Value", GetType(Double))
@@ -188,7 +188,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job23_CopyPlusAnElement_ToAccess_AndBuilderCopy_ToSqlServer()
+    Public Sub CopyPlusAnElement_ToAccess_AndBuilderCopy_ToSqlServer()
         Dim SSDBI As New clsDBAccessInfo With {.IDatabaseType = 2, .IAuthType = 2}
         SSDBI.SetSS(strServer, "MDALib_" & Guid.NewGuid.ToString("N").Substring(0, 8), "etr", "pw", 2, True)
         Run(Sub()
@@ -214,7 +214,7 @@ Public Class MDALibTests
     End Sub
 
     <Fact>
-    Public Sub Job24_GetSelm_ReturnsTheTickedItemsInTickOrder()
+    Public Sub GetSelm_ReturnsTheTickedItemsInTickOrder()
         Dim Ele() As String = {"", "Region", "Product", "Measures"}
         Dim ISef(3), ISe(3), NSel, IRtn, NPreTicked As Integer, NEle As Integer = 3
         Run(Sub() GenSubs.GSubs.GetSelm(Ele, ISef, NEle, "Dimensions", NSel, ISe, IRtn),

@@ -1,7 +1,7 @@
 Imports MDA_Creator
 
 ''' <summary>
-''' Jobs 16 and 17: MDA Out from ET's selection menu into an Access database file and into the SQL
+''' MDA Out from ET's selection menu into an Access database file and into the SQL
 ''' Server stand-in, each opened again with MDA's clsDatabase, and the data table that
 ''' clsMDABuilder.ShowCreateTableForms makes from a source; then the rules the build rests on.
 ''' </summary>
@@ -173,7 +173,7 @@ Public Class MdaOutTests
     ' ----- Jobs
 
     <Fact>
-    Public Sub Job16_MdaOutToAccess_Option3_MenuClosesAndTheViewerStartsWithTheFile()
+    Public Sub MdaOutToAccess_Option3_MenuClosesAndTheViewerStartsWithTheFile()
         Try
             Dim et As ET.clsETEleTab = MakeEt()
             ' The viewer's folder, as Preferences sets it: a script that notes its arguments.
@@ -202,7 +202,7 @@ Public Class MdaOutTests
     End Sub
 
     <Fact>
-    Public Sub Job16_MdaOutToSqlServer_Option2_OffersOnlyQualifyingAttributes()
+    Public Sub MdaOutToSqlServer_Option2_OffersOnlyQualifyingAttributes()
         strOut = "MdaOut_" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Try
             Dim et As ET.clsETEleTab = MakeEt()
@@ -222,7 +222,7 @@ Public Class MdaOutTests
     End Sub
 
     <Fact>
-    Public Sub Job17_ShowCreateTableForms_SqlServerSource_TableMenuJoinsASecondTable()
+    Public Sub ShowCreateTableForms_SqlServerSource_TableMenuJoinsASecondTable()
         Dim strDb As String = "J17_" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim bCreated As Boolean
         Try

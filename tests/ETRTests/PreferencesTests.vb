@@ -1,6 +1,6 @@
 Imports ETR
 
-''' <summary>Job 2: the preferences are written to ETRPreferences.txt and read back.</summary>
+''' <summary>The preferences are written to ETRPreferences.txt and read back.</summary>
 Public Class PreferencesTests
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports ETR
 
-''' <summary>Job 1: the start, from the trial record to the Add dialogs.</summary>
+''' <summary>The start, from the trial record to the Add dialogs.</summary>
 Public Class StartTests
 
     <Fact>
