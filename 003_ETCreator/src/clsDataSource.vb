@@ -77,9 +77,7 @@ Public Class clsDataSource
     End Select
 
     If bDBOpen Then
-      Dim dt As eDBType = CType(dsInfo.IDBTyp, eDBType)
-
-      strCurDataSource = "Current Data Source: " & dt.ToString & ": " & dsInfo.gDSN
+      strCurDataSource = "Current Data Source: " & dsInfo.IDBTyp.ToString & ": " & dsInfo.gDSN
       If dsInfo.gCat.Trim.Length > 0 Then
         strCurDataSource = strCurDataSource & " : " & dsInfo.gCat
       End If
