@@ -591,6 +591,17 @@ FD0:    Dim strOutput As String = "", strTemp As String, Pos As Integer
 
     End Function
 
+    Public Shared Sub QuitHiddenExcel(ByVal OExcel As Object)
+        ' after a failed export: an Excel never made visible would stay running unseen, so it is quit
+        Try
+            If OExcel IsNot Nothing AndAlso Not OExcel.Visible Then
+                OExcel.DisplayAlerts = False
+                OExcel.Quit()
+            End If
+        Catch
+        End Try
+    End Sub
+
     Public Shared Sub PutFileName(ByRef Folder As String, ByRef File As String, Optional ByVal Ttl As String = "Select the File to Write.", _
                  Optional ByVal Fltr As String = "Save Files (*.svv)|*.svv|All Files (*.*)|*.*")
 

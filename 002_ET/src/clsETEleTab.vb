@@ -2859,13 +2859,7 @@ Resort1:
 
             Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As System.Exception
-            Try
-                If ExcelApp IsNot Nothing AndAlso Not ExcelApp.Visible Then
-                    ExcelApp.DisplayAlerts = False
-                    ExcelApp.Quit()
-                End If
-            Catch
-            End Try
+            GSubs.QuitHiddenExcel(ExcelApp)
             MsgBox("** An error occurred loading Excel **." & vbCrLf & "Error Description: " & ex.Message)
         Finally
 

@@ -52,13 +52,7 @@ Public Class ExcelExport2
             System.Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As Exception
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            Try
-                If OExcelRefs IsNot Nothing AndAlso Not OExcelRefs.Visible Then
-                    OExcelRefs.DisplayAlerts = False
-                    OExcelRefs.Quit()
-                End If
-            Catch
-            End Try
+            GSubs.QuitHiddenExcel(OExcelRefs)
             MsgBox("** An error occurred loading Excel **." & vbCrLf & ex.Message)
         Finally
             ' Failures while releasing the references are ignored, so the Finally block never
@@ -143,13 +137,7 @@ Public Class ExcelExport2
             System.Windows.Forms.Cursor.Current = Cursors.Default
         Catch ex As Exception
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            Try
-                If OExcelRefs IsNot Nothing AndAlso Not OExcelRefs.Visible Then
-                    OExcelRefs.DisplayAlerts = False
-                    OExcelRefs.Quit()
-                End If
-            Catch
-            End Try
+            GSubs.QuitHiddenExcel(OExcelRefs)
             MsgBox("** An error occurred loading Excel **." & vbCrLf & ex.Message)
         Finally
             Try

@@ -2228,13 +2228,7 @@ LeavesDone:
             Oexcel.Visible = True
             Cursor.Current = Cursors.Default
         Catch exc As Exception
-            Try
-                If Oexcel IsNot Nothing AndAlso Not Oexcel.Visible Then
-                    Oexcel.DisplayAlerts = False
-                    Oexcel.Quit()
-                End If
-            Catch
-            End Try
+            GSubs.QuitHiddenExcel(Oexcel)
             MsgBox("** An error occurred loading Excel **." & vbCrLf & _
                    "Error Description: " & exc.Message)
         End Try
