@@ -45,14 +45,9 @@ Module Module1
             OExcel = Nothing
             GC.Collect()
         Catch ex As Exception
-            If OExcel IsNot Nothing Then
-                Try
-                    OExcel.Quit()
-                Catch
-                End Try
-                OExcel = Nothing
-                GC.Collect()
-            End If
+            QuitHiddenExcel(OExcel)
+            OExcel = Nothing
+            GC.Collect()
             MessageBox.Show("Unable to find Excel WorkSheet Name." & vbCrLf & ex.Message, "WorkSheet Name.", MessageBoxButtons.OK)
         End Try
 
