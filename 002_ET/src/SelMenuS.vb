@@ -1065,7 +1065,8 @@ Friend Class SelMenuS
                 Next
                 'now add back to lvSel
                 For I = ITemp To 1 Step -1
-                    lItem = lvSel.Items.Add(Selat.Display(Tmp(I)))
+                    ' As in lbSel_DragDrop: inserted in reverse at one index, in Ise's new order.
+                    lItem = lvSel.Items.Insert(INewPos - 1, Selat.Display(Tmp(I)))
                     lItem.Text = Selat.GetAtDesc(Tmp(I), Selat.IAtrDspP(1))
                     ' Image 3 and the "ID" & number tag match what CreateLVItemforIEle gives
                     ' element rows, so lvAvl_ItemCheck can find the row by its tag.
@@ -2318,7 +2319,7 @@ Friend Class SelMenuS
         Else
             If Selat.IHierOn Then
                 If tvAvl.Nodes.Count > 0 Then
-                    Dim node As System.Windows.Forms.TreeNode = tvAvl.Nodes(1)
+                    Dim node As System.Windows.Forms.TreeNode = tvAvl.Nodes(0)
 
                 End If
             ElseIf Selat.ILVAvail Then

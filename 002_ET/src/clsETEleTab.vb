@@ -1997,8 +1997,8 @@ Resort1:
 
                 Return Convert.ToDateTime(V)
 
-            Case 3 'Integer
-                Return Convert.ToInt32(V)
+            Case 3 'Integer, as StrV2 shows it: with digit grouping, e.g. 1,000
+                Return Integer.Parse(V, Globalization.NumberStyles.Number)
             Case Else 'Single 
                 Return Convert.ToDouble(V)
 

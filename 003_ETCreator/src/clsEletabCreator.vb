@@ -256,6 +256,7 @@ Public Class clsEletabCreator
         Dim bClearEt As Boolean = False
         Dim ISzn As Integer
         Dim bOK As Boolean = True
+        Dim bDupEt As Boolean = False   ' the table being read was skipped as a duplicate name
 
         ReadEtdSavefile = False
         Try
@@ -324,6 +325,10 @@ Public Class clsEletabCreator
                 If ICurKeyWord > 0 Then
                     LineCntr = 0
                 End If
+                ' et still holds another table after a duplicate, so the duplicate's own records are
+                ' passed over until the next table's data source.
+                If Keyword = KeyWordsI(3) Then bDupEt = False
+                If bDupEt And Keyword <> KeyWordsI(2) And Keyword <> KeyWordsI(27) Then Continue Do
 
                 Select Case Keyword
                     Case KeyWordsI(2)
@@ -347,6 +352,17 @@ Public Class clsEletabCreator
                                 ds.dsInfo.strUsername = SRLine
                             Case 6
                                 ds.dsInfo.strPassword = SRLine
+                                ' A savefile keeps no password, so a login that needs one is asked
+                                ' for it in the form that took it first.
+                                If SRLine.Length = 0 And ds.dsInfo.IDatabaseType = 2 And ds.dsInfo.IAuthType = enumAuthenticationType.eatSqlServer Then
+                                    Dim Sql As New frmSqlConnection
+                                    Sql.dsInfo = ds.dsInfo
+                                    If Sql.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Function
+                                ElseIf SRLine.Length = 0 And ds.dsInfo.IDatabaseType = 4 And ds.dsInfo.strUsername.Length > 0 Then
+                                    Dim ora As New frmOracleConnection
+                                    ora.dsInfo = ds.dsInfo
+                                    If ora.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Function
+                                End If
                                 If Not ds.OpenDataSource Then Exit Function
                                 Cursor.Current = Cursors.WaitCursor
                             Case 7
@@ -423,6 +439,7 @@ Public Class clsEletabCreator
                                 If LCase(ETName) = LCase(ET2.Desc) Then
                                     MsgBox(ET2.Desc & " is an Element Table name already in use.", MsgBoxStyle.OkOnly, "Element Table Name already defined.")
                                     JRet = 0
+                                    bDupEt = True
                                 End If
                             Next ET2
                             If JRet > 0 Then
@@ -649,7 +666,7 @@ Public Class clsEletabCreator
                 SW.WriteLine(EtItem.dsInfo.gDSN)
                 SW.WriteLine(EtItem.dsInfo.strDatabase)
                 SW.WriteLine(EtItem.dsInfo.strUsername)
-                SW.WriteLine(EtItem.dsInfo.strPassword)
+                SW.WriteLine("")    ' the password is not kept; reading the file asks for it
 
                 SW.WriteLine(EtItem.IAtSetup)
                 If EtItem.IAtSetup = 2 Then

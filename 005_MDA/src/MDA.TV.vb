@@ -206,8 +206,9 @@ Public Class clsPrintGrid
                 tabs(Icol) = iWidth
                 tabTot = tabTot + iWidth
                 ' The column that overflows is left for the next page. Example: widths 300, 400
-                ' and 500 with a margin width of 900 stop after column 1.
-                If tabTot > ev.MarginBounds.Width Then
+                ' and 500 with a margin width of 900 stop after column 1. The page's first column
+                ' always stays, so one wider than the page still moves the paging on.
+                If tabTot > ev.MarginBounds.Width And Icol > IStartCol Then
                     IStopCol = Icol - 1
                     Exit For
                 ElseIf Icol = DT.Columns.Count - 1 Then

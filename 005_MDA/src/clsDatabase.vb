@@ -438,6 +438,7 @@ Public Class clsDatabase
             Cmd.Dispose()
         Catch ex As Exception
             MessageBox.Show("Error in sql command: " & ex.Message, "Sql Error.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw    ' the callers' own Catch blocks report the failure
         End Try
         Return Num
     End Function

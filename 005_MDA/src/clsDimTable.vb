@@ -24,7 +24,7 @@ Public Class clsDimTable   'Dimension Table
 
             ' Build Create Table Command
             strSql = "CREATE TABLE " & GSubs.AddBraket(DimTit) _
-                        & "( " & DimTit & "_ID " & _
+                        & "( " & GSubs.AddBraket(DimTit & "_ID") & " " & _
                               "int PRIMARY KEY CLUSTERED" & ", " & _
                               GSubs.AddBraket(DimTit) & " varchar(" & MaxTitLen.ToString & "), "
             If NAtrs > 3 Then
@@ -115,15 +115,17 @@ Public Class clsDimTable   'Dimension Table
             End Using
         Catch ex As Exception
             MessageBox.Show("Error in sql command: " & ex.Message, "Sql Error.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
         Return Num
     End Function
     '----------------------------------------------------------------------------------
-    ' Insert Dimension Attribute, given ID
+    ' Set Dimension Attribute, given ID
     '----------------------------------------------------------------------------------
     Public Sub InsertAttribute(ByVal IRec As Integer, ByVal Attribute As String, ByVal AtrValue As String)
         AtrValue = AtrValue.Replace("'", "")
-        DB.GenNonQuerySql("Insert into " & GSubs.AddBraket(DimTit) & " (" & GSubs.AddBraket(Attribute) & ") Values ('" & AtrValue & "') ")
+        ' The element's row already exists, so its attribute is set in place.
+        ExecNonQueryWithValues("Update " & GSubs.AddBraket(DimTit) & " Set " & GSubs.AddBraket(Attribute) & "=? where " & GSubs.AddBraket(DimTit & "_ID") & "=" & IRec.ToString, {AtrValue})
     End Sub
     '-------------------------------------------------
     ' Update

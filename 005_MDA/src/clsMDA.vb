@@ -369,6 +369,7 @@ Public Class clsMDA
                         Catch exc As Exception
                             MessageBox.Show("Build error encountered.", "Build error encountered.")
                             bCancel = True
+                            Exit While
                         End Try
                     End If
                     bCancel = DB2.UpdateStatusForm(IRec, NRecs)

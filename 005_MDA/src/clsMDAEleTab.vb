@@ -553,13 +553,13 @@ Public Class clsMDAEleTab
         If Calc.IType = CalcType.SumAtribute And Calc.Value1.ToLower <> "mda_element_type" Then
             'Do this if calculation is for one attribute (not using ratio calc)
 
-            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & TableNameOnly & "_ID, " & AddBraket(TableNameOnly) &
+            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & AddBraket(TableNameOnly & "_ID") & ", " & AddBraket(TableNameOnly) &
                 ", " & AddBraket(Calc.Value1) & ", MDA_Element_Type) values (" & IRec.ToString & ",'" & Replace(Calc.Title, "'", "''") & "','" &
                 Replace(Calc.Value2, "'", "''") & "','Calculation')"
         ElseIf Calc.IType = CalcType.SumAtributeCombos Then
             'Do this when calculation is based on several atribute combinations.  The combinations
             'are stored in Values 1 & 2 separated by comas
-            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & TableNameOnly & "_ID, " & AddBraket(TableNameOnly) & ", "
+            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & AddBraket(TableNameOnly & "_ID") & ", " & AddBraket(TableNameOnly) & ", "
 
             'Number of values in lists is number of atribute values *2 because first list is elec types, second is elec values
             If Calc.List.Count = 0 Then Calc.GetAtrComboValues(cnn, Calc.Value1.Trim, Calc.List)
@@ -588,7 +588,7 @@ Public Class clsMDAEleTab
         Else
             ' The dimension table's ID column is the table name plus _ID, and its title column
             ' carries the table name itself. GetCalcs joins on the same names.
-            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & TableNameOnly & "_ID, " & AddBraket(TableNameOnly) &
+            Str = "Insert into " & AddBraket(TableNameOnly) & " (" & AddBraket(TableNameOnly & "_ID") & ", " & AddBraket(TableNameOnly) &
             ", MDA_Element_Type) values (" & IRec.ToString & ",'" & Replace(Calc.Title, "'", "''") & "','Calculation')"
         End If
 

@@ -13,7 +13,7 @@ Public Class clsNumbersTable
             Sql = "CREATE TABLE Numbers ( " & _
                       "Numbers_ID int  PRIMARY KEY CLUSTERED, "
             For I As Integer = 1 To NDim
-                Sql = Sql & DimTit(I) & "_ID int, "
+                Sql = Sql & GSubs.AddBraket(DimTit(I) & "_ID") & " int, "
             Next
             Sql = Sql & "Numbers float, "
             Sql = Sql & "NA smallint) "

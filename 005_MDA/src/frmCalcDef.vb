@@ -1122,7 +1122,7 @@ Public Class frmCalcDef
         ' Takes only IDs below NElmtNonCalc + ICalcIndex. Example: 10 elements and ICalcIndex = 3
         ' give IDs below 13, which are the elements plus calculations 1 and 2. This keeps a
         ' calculation from referring to itself or to later calculations.
-        Dim SelCalcEleAdp As New OleDbDataAdapter("Select * from [" & Selat.TableNameOnly & "]  Where " & Selat.TableNameOnly & "_ID < " & (Selat.NElmtNonCalc + ICalcIndex).ToString, Selat.cnn)
+        Dim SelCalcEleAdp As New OleDbDataAdapter("Select * from [" & Selat.TableNameOnly & "]  Where " & AddBraket(Selat.TableNameOnly & "_ID") & " < " & (Selat.NElmtNonCalc + ICalcIndex).ToString, Selat.cnn)
         SelCalcEleAdp.Fill(SelCalcEleTable)
         '
         EleTab = New clsMDAEleTab

@@ -494,7 +494,7 @@ Partial Public Class clsMDABuilder
             For I = 1 To NDim
                 ' The positional INSERTs in FillMDASSTables depend on this column order.
                 strCmd = "CREATE TABLE " & AddBraket(DimTit(I)) & "( " & _
-                            DimTit(I) & "_ID int  PRIMARY KEY CLUSTERED, " & _
+                            AddBraket(DimTit(I) & "_ID") & " int  PRIMARY KEY CLUSTERED, " & _
                             AddBraket(DimTit(I)) & " varchar(" & MaxTitLen.ToString & "), "
                 If NAttrSel(I) > 0 Then
                     For J = 1 To NAttrSel(I)
@@ -507,7 +507,7 @@ Partial Public Class clsMDABuilder
             Next I
             strCmd = "CREATE TABLE Numbers ( Numbers_ID int  PRIMARY KEY CLUSTERED, "
             For I = 1 To NDim
-                strCmd = strCmd & DimTit(I) & "_ID int, "
+                strCmd = strCmd & AddBraket(DimTit(I) & "_ID") & " int, "
             Next I
             strCmd = strCmd & "Numbers float, "
             strCmd = strCmd & "NA smallint) "

@@ -144,7 +144,7 @@ Partial Public Class frmCreateTableFromTable
       If MDABuilder.ds.IDBTyp = eDBType.Excel Then
         RSSql = "Select * From [" & MDABuilder.ds.WorkSheetName & "$]"
       Else
-        RSSql = "Select * From " & cmbTable.Text
+        RSSql = "Select * From " & AB(cmbTable.Text)
       End If
 
     End If

@@ -331,6 +331,32 @@ Public Class EtMenuTests
         Assert.Equal("East|North|South|West|" & "A|B|C|" & "Delta Works|", strLevels)
         Assert.Equal("Alpha Site|Eta Site|Beta Site|", strNorth)
         Assert.Equal(10, NAll)
+
+        ' A whole-number level of 1000 or more, shown with digit grouping, as MyFindFirst's key.
+        Dim Plants As ET.clsETEleTab = LoadET("Plant", "CREATE TABLE Plants (ID Integer, Name Text(20), Capacity Integer)",
+            {New Object() {1, "Ash", 1500}, New Object() {2, "Elm", 800}, New Object() {3, "Oak", 2000}}, "Name", {"Capacity"})
+        Plants.SetSort(1, {0, 1})
+        Dim IVal As Integer = Enumerable.Range(1, Plants.NAtVal(1)).First(Function(I) Plants.AtVal(I, 1) = FormatNumber(1500, 0))
+        Assert.Equal(1, Plants.MyFindFirst(1, {0, IVal}, 0))     ' read back without an error; a key short of the name matches no row, so ICurRw + 1 comes back
+    End Sub
+
+    <Fact>
+    Public Sub ListView_SelectedRowsDraggedBelowTheLast_KeepTheSelectionsOrder()
+        Dim et As ET.clsETEleTab = Sites()
+        et.ILVAvail = 1
+        For I As Integer = 1 To 4 : et.AddSel(I, I) : Next
+        Dim strRows As String = ""
+        Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Present(et, Sub(f)
+                        Dim lv As ListView = CType(f.Controls.Find("lvSel", True)(0), ListView)
+                        lv.Items(0).Selected = True : lv.Items(1).Selected = True
+                        For Each strField As String In {"ISelMode", "IDragAvl"} : GetType(ET.SelMenuS).GetField(strField, Flags).SetValue(f, 1) : Next
+                        GetType(ET.SelMenuS).GetMethod("lvSel_DragDrop", Flags).Invoke(f, {lv, New DragEventArgs(Nothing, 0, 0, 100000, DragDropEffects.Move, DragDropEffects.Move)})
+                        strRows = String.Concat(lv.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag) & "|"))
+                        CType(f, ET.SelMenuS).btnOK.PerformClick()
+                    End Sub)
+        Assert.Equal("ID3|ID4|ID1|ID2|", strRows)
+        Assert.Equal(strRows, String.Concat(Enumerable.Range(1, et.Nse).Select(Function(I) "ID" & et.Ise(I) & "|")))
     End Sub
 
     <Fact>

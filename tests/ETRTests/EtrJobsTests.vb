@@ -342,6 +342,14 @@ Public Class EtrJobsTests
                     StartEtr()
                     Assert.Equal("Shippers;Sql Server;" & strServer & ";" & strDb, Grid())
                     Assert.Equal("Federal Shipping|Speedy Express|United Package", Menus.Single())
+                    ' Saved without the password, which opening the file asks for again.
+                    Dim strEtd As String = Path.Combine(strDir, "s.etd")
+                    FileNames.Enqueue(strEtd) : Frm.btnSave.PerformClick()
+                    Assert.DoesNotContain("pw", File.ReadAllLines(strEtd))
+                    Frm.btnDeleteAll.PerformClick()
+                    FileNames.Enqueue(strEtd) : Frm.OpenToolStripMenuItem.PerformClick()
+                    Assert.Equal("Shippers;Sql Server;" & strServer & ";" & strDb, Grid())
+                    Assert.Equal(2, Shown.Where(Function(s) s = "frmSqlConnection").Count())
                 End Sub)
         Finally
             SqlClient.SqlConnection.ClearAllPools()
@@ -430,6 +438,10 @@ Public Class EtrJobsTests
                 Assert.Equal("Cust;Access;" & strDir & "/;Sales.mdb|Products;Excel;" & strDir & "/;Products.xlsx", strGrid)
                 Assert.Equal(strSettings, Settings(ETabs.Item("Cust")))
                 Assert.Equal("Aniseed Syrup|Chai|Chang", Menus.Last())
+                ETabs.Item("Products").NEEDecPlc = 3
+                FileNames.Enqueue(strB) : Frm.OpenToolStripMenuItem.PerformClick()   ' again, the current tables kept: the file's are skipped
+                Assert.Equal(strGrid, Grid())
+                Assert.Equal(3, ETabs.Item("Products").NEEDecPlc)
                 Frm.btnDeleteAll.PerformClick()
                 FileNames.Enqueue(strB) : Frm.tsbOpen.PerformClick()            ' the toolbar's Open
                 Assert.Equal(strGrid, Grid())

@@ -89,11 +89,20 @@ Public Class MDALibTests
                 Assert.Equal("North", MDAx.DB.DimTables(1).Read(2))
                 Assert.Equal(212.0, Value(MDAx, 2, 1, 2))
                 MDAx.DbWriteByPos({0, 2, 1, 2}, 7.25)
+                MDAx.DB.DimTables(1).InsertAttribute(2, "Manager", "Cy")
                 MDAx.DbClose()
                 MDAx = OpenMDA(New clsDBAccessInfo With {.strDbFile = Path.Combine(strDir, "Sales.mdb")})
                 Assert.Equal(7.25, Value(MDAx, 2, 1, 2))
                 Assert.Equal(211.0, Value(MDAx, 2, 1, 1))
+                Assert.Equal("Cy|3", MDAx.DB.DimTables(1).ReadAttribute(2, "Manager") & "|" & MDAx.DB.DimTables(1).GetAllElements().Rows.Count)
                 MDAx.DbClose()
+                ' A dimension title with a space: its table's ID column takes the whole name.
+                Dim DB As New clsDatabase(New clsDBAccessInfo With {.strDbFile = Path.Combine(strDir, "Space.mdb")})
+                Assert.True(DB.Create(1, {"", "Sales Region"}, {0, 3}, New String(1, 3) {}))
+                DB.CloseStatusForm()
+                DB.DimTables(1).Insert(1, "East", 0, Nothing, "Base_Element")
+                Assert.Equal("East", DB.DimTables(1).Read(1))
+                DB.Close()
             End Sub)
         Assert.Empty(Shown)
     End Sub
@@ -185,6 +194,23 @@ Public Class MDALibTests
             End Sub)
         ' The preview needs an installed printer (CUPS); with one, no error box may follow it.
         Assert.Equal(If(Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0, "PrintPreviewDialog", "PrintPreviewDialog,MessageBoxForm"), String.Join(",", Shown))
+
+        ' The pages themselves, drawn on a bitmap: a column wider than the page gets a page of its own.
+        Dim DTWide As New DataTable
+        DTWide.Columns.Add("Region") : DTWide.Columns.Add("Note")
+        DTWide.Rows.Add("East", New String("x"c, 60))
+        Dim PG As New clsPrintGrid, NPages As Integer, Args As Drawing.Printing.PrintPageEventArgs
+        Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(clsPrintGrid).GetField("DT", Flags).SetValue(PG, DTWide)
+        GetType(clsPrintGrid).GetField("Heading", Flags).SetValue(PG, "Grid")
+        Using Bmp As New Drawing.Bitmap(400, 300), G As Drawing.Graphics = Drawing.Graphics.FromImage(Bmp)
+            Do
+                Args = New Drawing.Printing.PrintPageEventArgs(G, New Drawing.Rectangle(10, 10, 200, 250), New Drawing.Rectangle(0, 0, 400, 300), New Drawing.Printing.PageSettings())
+                GetType(clsPrintGrid).GetMethod("PrintGrid", Flags).Invoke(PG, {Nothing, Args})
+                NPages += 1
+            Loop While Args.HasMorePages And NPages < 10
+        End Using
+        Assert.Equal(2, NPages)
     End Sub
 
     <Fact>

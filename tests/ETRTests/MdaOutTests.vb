@@ -232,12 +232,14 @@ Public Class MdaOutTests
             SqlRun(strDb, "CREATE TABLE Managers (ID int, Name varchar(10))")
             SqlRun(strDb, "INSERT INTO Sales VALUES (@p0, @p1, @p2, @p3), (@p4, @p5, @p6, @p7)", 1, "East", 2, 10.5, 2, "West", 1, 7.0)
             SqlRun(strDb, "INSERT INTO Managers VALUES (@p0, @p1), (@p2, @p3)", 1, "Bob", 2, "Ann")
-            Dim b As New clsMDABuilder, bOK As Boolean, strSql As String = ""
+            SqlRun(strDb, "CREATE TABLE [Sales Reps] (ID int, Name varchar(10))")
+            SqlRun(strDb, "INSERT INTO [Sales Reps] VALUES (@p0, @p1)", 1, "Cy")
+            Dim b As New clsMDABuilder, bOK As Boolean, strSql As String = "", strTable As String = "Sales"
             Dim Pick = Sub(lb As ListBox, s() As String)
                            lb.ClearSelected()
                            For Each Item As String In s : lb.SetSelected(lb.Items.IndexOf(Item), True) : Next
                        End Sub
-            Run(Sub() bOK = b.ShowCreateTableForms(),
+            Dim Handler As Action(Of Form) =
                 Sub(f)
                     Log.Add(f.GetType().Name)
                     If TypeOf f Is frmDBSelector Then
@@ -254,9 +256,10 @@ Public Class MdaOutTests
                             .btnTestSql.PerformClick() : .btnOK.PerformClick()
                         End With
                     ElseIf TypeOf f Is frmCreateTableFromTable Then
-                        ' Fields picked in two clicks, then Sales.MgrID linked to Managers.
+                        ' Fields picked in two clicks, then Sales.MgrID linked to Managers; or all of a table's fields.
                         With CType(f, frmCreateTableFromTable)
-                            .cmbTable.SelectedItem = "Sales"
+                            .cmbTable.SelectedItem = strTable
+                            If strTable <> "Sales" Then Pick(.lbAvlAtr, {"ID", "Name"}) : .btnSelectFields.PerformClick() : .btnOK.PerformClick() : Return
                             Pick(.lbAvlAtr, {"Region", "MgrID"}) : .btnSelectFields.PerformClick()
                             Pick(.lbAvlAtr, {"Sales"}) : .btnSelectFields.PerformClick()
                             .btnAddTables.PerformClick() : .btnOK.PerformClick()
@@ -270,13 +273,21 @@ Public Class MdaOutTests
                     Else
                         f.Close()
                     End If
-                End Sub)
+                End Sub
+            Run(Sub() bOK = b.ShowCreateTableForms(), Handler)
 
             Assert.True(bOK)
             Assert.Equal({"frmDBSelector", "frmSqlConnection", "frmCreateTableFromSql", "frmCreateTableFromTable", "frmAtIdx"}, Log)
             Assert.Equal("Select [Sales].Region, [Sales].MgrID, [Sales].Sales, [Managers].[Name] From [Sales], [Managers] Where [Sales].MgrID=Managers.ID", strSql.Trim())
             Assert.Equal("Region MgrID Sales Name|East 2 10.5 Ann|West 1 7 Bob", String.Join("|", {String.Join(" ", b.DataTbl.Columns.Cast(Of DataColumn))}.Concat(
                 b.DataTbl.Select("", "Region").Select(Function(r) String.Join(" ", r.ItemArray)))))
+            b.ds.cnn.Close()
+
+            strTable = "Sales Reps" : b = New clsMDABuilder
+            Run(Sub() bOK = b.ShowCreateTableForms(), Handler)
+            Assert.True(bOK)
+            Assert.Equal("Select * From [Sales Reps]", strSql.Trim())
+            Assert.Equal("1 Cy", String.Join(" ", b.DataTbl.Rows(0).ItemArray))
             b.ds.cnn.Close()
         Finally
             Directory.Delete(strDir, True)
@@ -296,6 +307,18 @@ Public Class MdaOutTests
                                   {"apple", "Y", 4, 40}, {"Banana", "Y", 5, 0}, {"apple", "x", 0, 0})))
             Assert.Equal("Site_Area: 1 apple | 2 Banana | 3 cherry" & vbLf & "Kind: 1 x | 2 Y" & vbLf & "Measures: 1 Qty | 2 Cost" & vbLf &
                          "Numbers: 3:1.2.1=6 4:1.2.2=60 5:2.1.1=3 6:2.1.2=30 7:2.2.1=5 9:3.1.1=1 10:3.1.2=10", Dump(strOut))
+
+            ' A title with a space, into SQL Server: the sort and the tables' ID columns take it bracketed.
+            strOut = "MdaOut_" & Guid.NewGuid.ToString("N").Substring(0, 8) : strDims = "Sales Region"
+            Assert.True(Build(Tab("Sales Region,Qty#,Cost#", {"East", 1, 2})))
+            Assert.Equal("Sales Region: 1 East" & vbLf & "Measures: 1 Qty | 2 Cost" & vbLf & "Numbers: 1:1.1=1 2:1.2=2", Dump(strOut))
+            Dim DBI As New MDA.clsDBAccessInfo With {.IDatabaseType = 2}
+            DBI.SetSS(strServer, strOut, "etr", "pw", 2, False)
+            Dim DB As New MDA.clsDatabase(DBI)
+            Assert.True(DB.Connect() AndAlso DB.Open())
+            Assert.Equal("East", DB.DimTables(1).Read(1))        ' found by its ID column, [Sales Region_ID]
+            DB.Close()
+            SqlRun("master", "DROP DATABASE [" & strOut & "]")
         Finally
             Directory.Delete(strDir, True)
         End Try
