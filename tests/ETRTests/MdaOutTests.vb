@@ -308,7 +308,7 @@ Public Class MdaOutTests
             Assert.Equal("Site_Area: 1 apple | 2 Banana | 3 cherry" & vbLf & "Kind: 1 x | 2 Y" & vbLf & "Measures: 1 Qty | 2 Cost" & vbLf &
                          "Numbers: 3:1.2.1=6 4:1.2.2=60 5:2.1.1=3 6:2.1.2=30 7:2.2.1=5 9:3.1.1=1 10:3.1.2=10", Dump(strOut))
 
-            ' A title with a space, into SQL Server: the sort and the tables' ID columns take it bracketed.
+            ' A title with a space, into SQL Server: the tables' ID columns take it bracketed.
             strOut = "MdaOut_" & Guid.NewGuid.ToString("N").Substring(0, 8) : strDims = "Sales Region"
             Assert.True(Build(Tab("Sales Region,Qty#,Cost#", {"East", 1, 2})))
             Assert.Equal("Sales Region: 1 East" & vbLf & "Measures: 1 Qty | 2 Cost" & vbLf & "Numbers: 1:1.1=1 2:1.2=2", Dump(strOut))
